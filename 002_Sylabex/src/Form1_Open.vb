@@ -201,7 +201,7 @@ Public Class Form1_Open
         If Strings.Right(TestData4, 1) <> "\" Then TestData4 = TestData4 & "\"
 
         ' ﾃﾞｰﾀﾌｧｲﾙの取得と制限
-        FileSys = System.IO.Directory.GetFiles(TestData4, "*", System.IO.SearchOption.AllDirectories)
+        FileSys = System.IO.Directory.GetFiles(Replace(TestData4, "\", IO.Path.DirectorySeparatorChar), "*", System.IO.SearchOption.AllDirectories)
         Saiencom.Mdb_max = 0
         For Saiencom.i = 0 To FileSys.Length - 1
             ' Skip the SAIENDB.MDB and SAIPLAN.MDB files and anything that is not .mdb. The UCase
@@ -244,8 +244,8 @@ Public Class Form1_Open
             .BeginUpdate()
 
             For Saiencom.i = 1 To Saiencom.Mdb_max
-                myStr(1) = Saiencom.CNull(Saiencom.MdbTbl(Saiencom.i).Tenpo, "")
-                myStr(2) = Saiencom.CNull(Saiencom.MdbTbl(Saiencom.i).Uriba, "")
+                myStr(1) = Saiencom.CNull(Saiencom.MdbTbl(Saiencom.i).Uriba, "")
+                myStr(2) = Saiencom.CNull(Saiencom.MdbTbl(Saiencom.i).Tenpo, "")
                 myStr(3) = Saiencom.CNull(Saiencom.MdbTbl(Saiencom.i).FileN, "")
                 .Items.Add(New ListViewItem(New String() {myStr(1), myStr(2), myStr(3)}))
             Next
@@ -493,7 +493,7 @@ Public Class Form1_Open
 
 
                 If Dir(dbData) <> "" Then
-                    a = System.Drawing.Image.FromFile(dbData)
+                    a = System.Drawing.Image.FromFile(Replace(dbData, "\", IO.Path.DirectorySeparatorChar))
 
                     ' 画像を作成する
                     hdc = 0

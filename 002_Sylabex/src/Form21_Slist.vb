@@ -187,7 +187,7 @@ Public Class Form21_Slist
                             w_Path = CNull(datSet5.Tables("品名台帳").Rows(0).Item("イメージ"), "")
                         End If
                         If Dir(w_Path, vbNormal) <> "" Then
-                            Dim morg As Image = Bitmap.FromFile(w_Path)
+                            Dim morg As Image = Bitmap.FromFile(Replace(w_Path, "\", IO.Path.DirectorySeparatorChar))
                             '表示位置をクリア
                             w_Top = 0
                             w_Left = 0

@@ -846,5 +846,207 @@ KENSAKU:
 
     End Sub
 
+    Private Sub Excel_Tana_Rtn()
+        Call Excel_Hyo_Rtn(0)
+    End Sub
+
+    Private Sub Excel_Tana1_Rtn()
+        Call Excel_Hyo_Rtn(1)
+    End Sub
+
+    Private Sub Excel_Tana2_Rtn()
+        Call Excel_Hyo_Rtn(2)
+    End Sub
+
+    Private Sub Excel_Tana3_Rtn()
+        Call Excel_Hyo_Rtn(3)
+    End Sub
+
+    ''' <summary>
+    ''' Writes the garden that is open to FileName1: 菜園表 (kinds 0 to 2) or 菜園図 (kind 3).
+    ''' </summary>
+    Private Sub Excel_Hyo_Rtn(ByVal Kind As Integer)
+        Dim xlApp1 As Object
+        Dim xlBk1 As Object
+        Dim xlSht1 As Object
+
+        xlApp1 = CreateObject("Excel.Application")
+
+        If xlApp1 Is Nothing Then
+            Call MsgBox("Microsoft Excel がインストールされていないか、バージョンが最新ではありません。", MsgBoxStyle.Exclamation, "エクセル作成")
+            Exit Sub
+        End If
+
+        xlBk1 = xlApp1.Workbooks.Add
+        xlBk1.Worksheets.Add(before:=xlBk1.Worksheets(1), Count:=1)
+
+        xlSht1 = xlBk1.Worksheets(1)
+
+        If Kind = 3 Then
+            Call Excel_Zu_Sheet_Rtn(xlSht1)
+        Else
+            Call Excel_Hyo_Sheet_Rtn(xlSht1, Kind)
+        End If
+
+        xlSht1 = Nothing
+
+        Try
+            xlBk1.SaveAs(filename:=FileName1)
+
+            xlBk1.Close()
+            xlApp1.Quit()
+
+            xlBk1 = Nothing
+            xlApp1 = Nothing
+
+            Sw_Rc = 0
+        Catch ex As Exception
+            Call MsgBox("保存に失敗しました(Excelが起動中であるか、Excelのバージョンが違います。)", MsgBoxStyle.Exclamation, "エラー")
+            Sw_Rc = 1
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' 菜園表 of the garden that is open on xlSht1: a line per section with 畑番号, 畑名, 畝番号, 区画番号, JANコード,
+    ''' 品名, 開始日, 終了日 and the items chosen on the print screen (Sw_Opt3). Kind 1 places each
+    ''' vegetable's picture beside its line, kind 2 adds the section's length and width in cm.
+    ''' </summary>
+    Private Sub Excel_Hyo_Sheet_Rtn(ByVal xlSht1 As Object, ByVal Kind As Integer)
+        Dim i As Integer
+        Dim j As Integer
+        Dim wHat As Integer
+        Dim wUne As Integer
+        Dim wKuk As Integer
+        Dim wSyo As Long
+        Dim wPic As String
+        Dim wHead As New List(Of String)
+        Dim wItem As New List(Of Object)
+
+        xlSht1.Name = "菜園表"
+
+        xlSht1.Cells(1, 2).ColumnWidth = 16
+        xlSht1.Cells(1, 5).ColumnWidth = 14
+        xlSht1.Cells(1, 6).ColumnWidth = 16
+
+        wHead.AddRange(New String() {"畑番号", "畑名", "畝番号", "区画番号", "JANコード", "品名", "開始日", "終了日"})
+        Select Case Sw_Opt3
+            Case 0
+                wHead.Add("メモ")
+            Case 1
+                wHead.Add("施肥")
+            Case 2
+                wHead.Add("農薬")
+            Case 3
+                wHead.AddRange(New String() {"メモ", "施肥", "農薬"})
+            Case Else
+                wHead.Add("一口メモ")
+        End Select
+        If Kind = 2 Then
+            wHead.AddRange(New String() {"長さ(cm)", "幅(cm)"})
+        End If
+
+        i = 0
+        If Sw_Head = 1 Then
+            For j = 1 To wHead.Count
+                xlSht1.Cells(1, j) = wHead(j - 1)
+            Next j
+            i = i + 1
+        End If
+
+        For wHat = 1 To Hat_max
+            For wUne = 1 To Une_max(wHat)
+                For wKuk = 1 To Kuk_max(wHat, wUne)
+                    i = i + 1
+                    With KukTbl(wHat, wUne, wKuk)
+                        wSyo = Syo_Ix_Rtn(.Jan)
+                        wItem.Clear()
+                        wItem.AddRange(New Object() {HatTbl(wHat).GonNo, HatTbl(wHat).GonMei, wUne, .IX3, .Jan, Syo_Name_Rtn(.Jan), .Sday, .Eday})
+                        Select Case Sw_Opt3
+                            Case 0
+                                wItem.Add(.Memo)
+                            Case 1
+                                wItem.Add(.Hiryo)
+                            Case 2
+                                wItem.Add(.Noyaku)
+                            Case 3
+                                wItem.AddRange(New Object() {.Memo, .Hiryo, .Noyaku})
+                            Case Else
+                                wItem.Add(If(wSyo > 0, SyoTbl(wSyo).Comment, ""))
+                        End Select
+                        ' The length runs along the row, as Cal_Tana_Wide lays the sections out.
+                        If Kind = 2 And Sw_Hira = 0 Then
+                            wItem.AddRange(New Object() {.X2 - .X1, .Y2 - .Y1})
+                        ElseIf Kind = 2 Then
+                            wItem.AddRange(New Object() {.Y2 - .Y1, .X2 - .X1})
+                        End If
+                    End With
+                    For j = 1 To wItem.Count
+                        xlSht1.Cells(i, j) = wItem(j - 1)
+                    Next j
+                    xlSht1.Cells(i, 5).HorizontalAlignment = xlHAlignRight
+                    xlSht1.Cells(i, 5).NumberFormatLocal = "#############"
+
+                    ' The picture is the 品名台帳's イメージ file, else the picture folder & JAN & ".jpg".
+                    If Kind = 1 And wSyo > 0 Then
+                        wPic = SyoTbl(wSyo).Pic
+                        If Trim(wPic) = "" Then
+                            wPic = Sw_PicPath
+                            If Microsoft.VisualBasic.Right(wPic, 1) <> "\" Then
+                                wPic = wPic & "\"
+                            End If
+                            wPic = wPic & SyoTbl(wSyo).Jan & ".jpg"
+                        End If
+                        If Dir(wPic, vbNormal) <> "" Then
+                            xlSht1.Cells(i, j).RowHeight = 48
+                            xlSht1.Shapes.AddPicture(wPic, False, True, xlSht1.Cells(i, j).Left, xlSht1.Cells(i, j).Top, 48, 48)
+                        End If
+                    End If
+                Next wKuk
+            Next wUne
+        Next wHat
+
+    End Sub
+
+    ''' <summary>
+    ''' 菜園図: the garden drawn in the cells of xlSht1. Each plot takes a block of columns, side by side: its name,
+    ''' then a sheet row per 畝 with an empty row for the path after it, and a bordered cell per
+    ''' section holding its vegetable's name, centred.
+    ''' </summary>
+    Private Sub Excel_Zu_Sheet_Rtn(ByVal xlSht1 As Object)
+        Dim i As Integer
+        Dim j As Integer
+        Dim wHat As Integer
+        Dim wUne As Integer
+        Dim wKuk As Integer
+        Dim wWide As Integer
+
+        xlSht1.Name = "菜園図"
+
+        j = 1
+        For wHat = 1 To Hat_max
+            xlSht1.Cells(1, j) = HatTbl(wHat).GonMei
+            wWide = 1
+            i = 2
+            For wUne = 1 To Une_max(wHat)
+                For wKuk = 1 To Kuk_max(wHat, wUne)
+                    xlSht1.Cells(i, j + wKuk - 1).ColumnWidth = 12
+                    xlSht1.Cells(i, j + wKuk - 1) = Syo_Name_Rtn(KukTbl(wHat, wUne, wKuk).Jan)
+                    xlSht1.Cells(i, j + wKuk - 1).HorizontalAlignment = xlHAlignCenter
+                    xlSht1.Cells(i, j + wKuk - 1).Borders(xlEdgeLeft).LineStyle = xlContinuous
+                    xlSht1.Cells(i, j + wKuk - 1).Borders(xlEdgeTop).LineStyle = xlContinuous
+                    xlSht1.Cells(i, j + wKuk - 1).Borders(xlEdgeBottom).LineStyle = xlContinuous
+                    xlSht1.Cells(i, j + wKuk - 1).Borders(xlEdgeRight).LineStyle = xlContinuous
+                Next wKuk
+                If Kuk_max(wHat, wUne) > wWide Then
+                    wWide = Kuk_max(wHat, wUne)
+                End If
+                ' The row, then an empty sheet row for the path after it.
+                i = i + 2
+            Next wUne
+            j = j + wWide + 1
+        Next wHat
+
+    End Sub
 
 End Class

@@ -59,7 +59,7 @@ LndForm:
 
         ' This appends a trailing backslash to the shared path for good. For example, "C:\Data"
         ' becomes "C:\Data\", giving "C:\Data\Hinmei.CSV".
-        If Right(Sw_DatPath, 1) <> "\" Then Sw_DatPath = Sw_DatPath & "\"
+        If Strings.Right(Sw_DatPath, 1) <> "\" Then Sw_DatPath = Sw_DatPath & "\"
 
         Select Case Cbo_exp.SelectedIndex
             Case 0

@@ -726,8 +726,9 @@ Partial Module Saiencom
         ByVal bRepaint As Long) As Long
 
 
-    Public Declare Sub Sleep Lib "kernel32" Alias "Sleep" _
-      (ByVal dwMilliseconds As Long)
+    Public Sub Sleep(ByVal dwMilliseconds As Long)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
     Public Declare Function SavetoJPEG Lib "SaveJPG.DLL" _
         (ByVal bmpf As String, ByVal jpgf As String, _
         ByVal Value As Byte, ByVal Prgrs As Boolean) As Integer
@@ -1407,17 +1408,17 @@ Partial Module Saiencom
     ''' </summary>
     Public Sub MkDir_rtn()
         Try
-            MkDir("C:\菜園プランナー")
+            MkDir(Replace("C:\菜園プランナー", "\", IO.Path.DirectorySeparatorChar))
         Catch ex As Exception
 
         End Try
         Try
-            MkDir("C:\菜園プランナー\DATA")
+            MkDir(Replace("C:\菜園プランナー\DATA", "\", IO.Path.DirectorySeparatorChar))
         Catch ex As Exception
 
         End Try
         Try
-            MkDir("C:\菜園プランナー\PIC")
+            MkDir(Replace("C:\菜園プランナー\PIC", "\", IO.Path.DirectorySeparatorChar))
         Catch ex As Exception
 
         End Try
@@ -1640,6 +1641,7 @@ Partial Module Saiencom
             SyoTbl(Syo_now).Rensaku = CNull(datSet2.Tables("品名台帳").Rows(i).Item("連作間隔"), 0)
             SyoTbl(Syo_now).Teikyo = CNull(datSet2.Tables("品名台帳").Rows(i).Item("提供"), 0)
             SyoTbl(Syo_now).Comment = CNull(datSet2.Tables("品名台帳").Rows(i).Item("コメント"), 0)
+            SyoTbl(Syo_now).Pic = CNull(datSet2.Tables("品名台帳").Rows(i).Item("イメージ"), "")
             Sw_OK = 0
             ' Only the first unregistered 大分類 found is kept in Sw_Err_Msg. Later items do not
             ' overwrite it.
