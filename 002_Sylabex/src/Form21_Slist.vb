@@ -81,7 +81,7 @@ Public Class Form21_Slist
             strSQL = "SELECT * FROM 品名台帳 WHERE ＪＡＮコード >= '" & Replace(JanStartW, "'", "''") & "'"
             strSQL = strSQL & " ORDER BY ＪＡＮコード "
         Else
-            strSQL = "SELECT * FROM 品名台帳 WHERE 野菜名 LIKE '%" & Replace(NameStartW, "'", "''") & "%'"
+            strSQL = "SELECT * FROM 品名台帳 WHERE 品名 LIKE '%" & Replace(NameStartW, "'", "''") & "%'"
             strSQL = strSQL & " AND ＪＡＮコード >= '" & Replace(JanStartW, "'", "''") & "'"
             strSQL = strSQL & " ORDER BY ＪＡＮコード "
         End If
@@ -95,7 +95,7 @@ Public Class Form21_Slist
                 .BeginUpdate()
                 For i = 0 To datSet2.Tables("品名台帳").Rows.Count - 1
                     Dp_Data(1) = CNull(datSet2.Tables("品名台帳").Rows.Item(CInt(i)).Item("ＪＡＮコード"), "")
-                    Dp_Data(2) = CNull(datSet2.Tables("品名台帳").Rows.Item(CInt(i)).Item("野菜名"), "")
+                    Dp_Data(2) = CNull(datSet2.Tables("品名台帳").Rows.Item(CInt(i)).Item("品名"), "")
                     .Items.Add(New ListViewItem(New String() {Dp_Data(1), Dp_Data(2)}))
                     ' An empty start code, as on first load, takes the first listed code, so the
                     ' history and Txt_Sjan hold a real code.
@@ -341,7 +341,7 @@ Public Class Form21_Slist
             Exit Sub
         End If
         NameStartW = Txt_Name.Text
-        JanStartW = "1"
+        Txt_Sjan.Text = "1"
         Cmd_Next_Click(sender, e)
     End Sub
 

@@ -83,6 +83,8 @@ Public Class Form51_syo
         Sw_Syo_update = 0
 
         DataGridView1.Focus() '20100221
+        ' Mono starts editing the first cell before it is filled: show it its value, or leaving the grid blanks it.
+        DataGridView1.RefreshEdit()
 
     End Sub
 

@@ -53,6 +53,8 @@ Public Class Form52_dai
         Sw_Dai_update = 0
 
         DataGridView1.Focus()
+        ' Mono starts editing the first cell before it is filled: show it its value, or leaving the grid blanks it.
+        DataGridView1.RefreshEdit()
 
     End Sub
 

@@ -82,6 +82,8 @@ Public Class Form54_tin
         ' as an update.
         Sw_Tin_update = 0                        ' 数値更新に変わったのかを判定する様、クリア　
         DataGridView1.Focus()
+        ' Mono starts editing the first cell before it is filled: show it its value, or leaving the grid blanks it.
+        DataGridView1.RefreshEdit()
 
     End Sub
 

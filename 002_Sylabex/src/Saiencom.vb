@@ -1640,7 +1640,7 @@ Partial Module Saiencom
             SyoTbl(Syo_now).Kday = CNull(datSet2.Tables("品名台帳").Rows(i).Item("収穫日数"), 0)
             SyoTbl(Syo_now).Rensaku = CNull(datSet2.Tables("品名台帳").Rows(i).Item("連作間隔"), 0)
             SyoTbl(Syo_now).Teikyo = CNull(datSet2.Tables("品名台帳").Rows(i).Item("提供"), 0)
-            SyoTbl(Syo_now).Comment = CNull(datSet2.Tables("品名台帳").Rows(i).Item("コメント"), 0)
+            SyoTbl(Syo_now).Comment = CNull(datSet2.Tables("品名台帳").Rows(i).Item("コメント"), "")
             SyoTbl(Syo_now).Pic = CNull(datSet2.Tables("品名台帳").Rows(i).Item("イメージ"), "")
             Sw_OK = 0
             ' Only the first unregistered 大分類 found is kept in Sw_Err_Msg. Later items do not

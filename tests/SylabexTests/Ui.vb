@@ -106,6 +106,11 @@ Public MustInherit Class GardenTest
                End Sub)
     End Sub
 
+    ''' <summary>Rows of a query on the garden's own connection (0: the plan, 1: the masters).</summary>
+    Protected Shared Function Query(ByVal sql As String, Optional ByVal db As Integer = 1) As DataRowCollection
+        Return Saiencom.sqlDb(db).datasetFetch(db, sql, New DataSet, "t").Tables("t").Rows
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Ui.CloseAll()
     End Sub
