@@ -170,7 +170,7 @@ Public Class Form7_Imp
         '   指定ファイル名をセット
         Dim fname As String = Txt_imp_file.Text
         '   読込用ファイルをオープン
-        Dim sr As New IO.StreamReader(fname, Encoding.Default)
+        Dim sr As New IO.StreamReader(fname, Encoding.GetEncoding("Shift_JIS"))
         '===>V6.0.4 End
 
         Do While sr.Peek >= 0
@@ -182,10 +182,10 @@ Public Class Form7_Imp
             Buf = sr.ReadLine()
             Call Csv_Henkan()
             System.Console.WriteLine("■read_csv■" & Buf & ON_text(1))
-            ' A first field of a single space stops reading the whole file and sets Sw_Rc = 2, so
-            ' the final message reports an error. Lines before it have already been written and
-            ' stay written.
-            If ON_text(1) = " " Then
+            ' An empty first field stops reading the whole file and sets Sw_Rc = 2, so the final
+            ' message reports an error. Lines before it have already been written and stay
+            ' written.
+            If Trim(ON_text(1)) = "" Then
                 Sw_Rc = 2       '入力エラー
                 Exit Do
             End If
@@ -281,7 +281,7 @@ Public Class Form7_Imp
         '   指定ファイル名をセット
         Dim fname As String = Txt_imp_file.Text
         '   読込用ファイルをオープン
-        Dim sr As New IO.StreamReader(fname, Encoding.Default)
+        Dim sr As New IO.StreamReader(fname, Encoding.GetEncoding("Shift_JIS"))
         '===>V6.0.4 End
 
 
@@ -302,7 +302,7 @@ Public Class Form7_Imp
             Buf = sr.ReadLine()
             Call Csv_Henkan()
             System.Console.WriteLine("■read_csv■" & Buf & ON_text(1))
-            If ON_text(1) = " " Then
+            If Trim(ON_text(1)) = "" Then
                 Sw_Rc = 2       '入力エラー
                 Exit Do
             End If
