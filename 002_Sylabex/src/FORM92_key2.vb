@@ -5,6 +5,7 @@ Public Class Form92_key2
     End Sub
 
     Private Sub Cmd_Web_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_Web.Click
-        System.Diagnostics.Process.Start("http://www.vendor.example/torokusp.htm")
+        ' Mono's Process.Start of an address fails even where xdg-open is installed: hand it the address.
+        System.Diagnostics.Process.Start("xdg-open", "http://www.vendor.example/torokusp.htm")
     End Sub
 End Class

@@ -33,6 +33,7 @@ Public Class Form9_VL
 
     Private Sub Cmd_Web_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_Web.Click
         '既定のブラウザでホームページを開く
-        System.Diagnostics.Process.Start("http://www.vendor.example/")
+        ' Mono's Process.Start of an address fails even where xdg-open is installed: hand it the address.
+        System.Diagnostics.Process.Start("xdg-open", "http://www.vendor.example/")
     End Sub
 End Class

@@ -12,6 +12,8 @@ Public Module Ui
     Private ReadOnly answered As New HashSet(Of Form)
 
     Public Answer As DialogResult = DialogResult.OK
+    ''' <summary>Also writes each message to standard output, for a parent process to read.</summary>
+    Public Echo As Boolean
     ''' <summary>The program's default form instances, as its own code reaches them.</summary>
     Friend ReadOnly Property Forms As Global.Sylabex.My.MyProject.MyForms
         Get
@@ -55,6 +57,7 @@ Public Module Ui
         For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If box.GetType().Name = "MessageBoxForm" AndAlso box.Visible AndAlso answered.Add(box) Then
                 Shown.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                If Echo Then Console.WriteLine(Shown.Last())
                 box.DialogResult = Answer
             End If
         Next
