@@ -22,8 +22,6 @@ Namespace DataDynamics.ActiveReports
         Public ReadOnly Property Sections As New List(Of Section)
         Public ReadOnly Property Document As New Document.Document("ARNet Document")
         Public Property DataSource As Object
-        Public Property PageSettings As New PageSettings
-        Public Property PrintWidth As Single
 
         Public Sub Run(ByVal syncDocument As Boolean)
             Document.Lines.Clear()
@@ -85,8 +83,6 @@ Namespace DataDynamics.ActiveReports
 
     Public Class Section
         Public Property Name As String
-        Public Property Height As Single
-        Public Property BackColor As Color
         Public ReadOnly Property Controls As New List(Of ARControl)
     End Class
     Public Class ReportHeader : Inherits Section : End Class
@@ -99,15 +95,11 @@ Namespace DataDynamics.ActiveReports
         Public Property Name As String
         Public Property Left As Single
         Public Property Top As Single
-        Public Property Width As Single
-        Public Property Height As Single
         Public Property Visible As Boolean = True
         Public Property ForeColor As Color = Color.Black
-        Public Property Font As Font
         Public Property DataField As String = ""
         Public Property Value As Object
         Public Property Text As String
-        Public Property Alignment As Integer
     End Class
     Public Class TextBox : Inherits ARControl : End Class
     Public Class Line : Inherits ARControl : End Class

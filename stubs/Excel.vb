@@ -138,19 +138,13 @@ Namespace Excel
         Public Property NumberFormatLocal As String = ""
         Public ReadOnly Property Borders As New Borders
 
-        Public Property ColumnWidth As Double
-            Get
-                Return sheet.ColumnPoints(Column) / 6
-            End Get
+        Public WriteOnly Property ColumnWidth As Double
             Set(ByVal value As Double)
                 sheet.ColumnWidths(Column) = value
             End Set
         End Property
 
-        Public Property RowHeight As Double
-            Get
-                Return sheet.RowPoints(Row)
-            End Get
+        Public WriteOnly Property RowHeight As Double
             Set(ByVal value As Double)
                 sheet.RowHeights(Row) = value
             End Set

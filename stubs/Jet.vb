@@ -106,15 +106,10 @@ Namespace OleDb
 
         Public Property Transaction As OleDbTransaction
         Public Property CommandTimeout As Integer
-        Public ReadOnly Property Parameters As New List(Of Object)
 
-        ''' <summary>The command takes part in the connection's open transaction.</summary>
+        ''' <summary>SQLite keeps one transaction a connection, so the command takes part in the open one.</summary>
         Friend Function Prepare() As SqliteCommand
-            Dim cmd As New SqliteCommand(OleDbConnection.Fold(commandText), connection.Inner)
-            For Each value As Object In Parameters
-                cmd.Parameters.Add(New SqliteParameter() With {.Value = value})
-            Next
-            Return cmd
+            Return New SqliteCommand(OleDbConnection.Fold(commandText), connection.Inner)
         End Function
 
         Public Function ExecuteNonQuery() As Integer
@@ -127,10 +122,6 @@ Namespace OleDb
     Public Class OleDbDataAdapter
         Public Sub New(ByVal selectCommandText As String, ByVal selectConnection As OleDbConnection)
             SelectCommand = New OleDbCommand(selectCommandText, selectConnection)
-        End Sub
-
-        Public Sub New(ByVal selectCommand As OleDbCommand)
-            Me.SelectCommand = selectCommand
         End Sub
 
         Public Property SelectCommand As OleDbCommand
