@@ -153,21 +153,13 @@ Namespace Excel
         ''' <summary>Distance in points from the sheet's left edge.</summary>
         Public ReadOnly Property Left As Double
             Get
-                Dim points As Double = 0
-                For c As Integer = 1 To Column - 1
-                    points += sheet.ColumnPoints(c)
-                Next
-                Return points
+                Return Enumerable.Range(1, Column - 1).Sum(Function(c) sheet.ColumnPoints(c))
             End Get
         End Property
 
         Public ReadOnly Property Top As Double
             Get
-                Dim points As Double = 0
-                For r As Integer = 1 To Row - 1
-                    points += sheet.RowPoints(r)
-                Next
-                Return points
+                Return Enumerable.Range(1, Row - 1).Sum(Function(r) sheet.RowPoints(r))
             End Get
         End Property
 
