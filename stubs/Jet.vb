@@ -8,7 +8,6 @@ Namespace OleDb
     Public Class OleDbConnection
         Private ReadOnly connectionText As String
         Friend Inner As SqliteConnection
-        Friend Current As OleDbTransaction
 
         Public Sub New()
             Me.New("")
@@ -46,8 +45,7 @@ Namespace OleDb
         End Sub
 
         Public Function BeginTransaction() As OleDbTransaction
-            Current = New OleDbTransaction(Me, Inner.BeginTransaction())
-            Return Current
+            Return New OleDbTransaction(Me, Inner.BeginTransaction())
         End Function
 
         ''' <summary>
@@ -81,16 +79,11 @@ Namespace OleDb
 
         Public Sub Commit()
             inner.Commit()
-            Ended()
+            Connection = Nothing
         End Sub
 
         Public Sub Rollback()
             inner.Rollback()
-            Ended()
-        End Sub
-
-        Private Sub Ended()
-            If Connection.Current Is Me Then Connection.Current = Nothing
             Connection = Nothing
         End Sub
     End Class

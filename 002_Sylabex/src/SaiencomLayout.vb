@@ -242,10 +242,11 @@ Partial Module Saiencom
 
     ''' <summary>品名 of a JAN code from SyoTbl, or "" when it is not there.</summary>
     Public Function Syo_Name_Rtn(ByVal Jan As String) As String
-        If Syo_Ix_Rtn(Jan) = 0 Then
+        Dim wSyo As Long = Syo_Ix_Rtn(Jan)
+        If wSyo = 0 Then
             Return ""
         End If
-        Return SyoTbl(Syo_Ix_Rtn(Jan)).Hinmei
+        Return SyoTbl(wSyo).Hinmei
     End Function
 
 End Module
