@@ -104,14 +104,18 @@ Public Class Form2_Main
 
     Private Sub Menu_Syo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_Syo.Click
         Form51_syo.ShowDialog(Me)
+        ' Close hides a dialog without disposing it: a new instance starts the next opening afresh.
+        Form51_syo.Dispose()
     End Sub
 
     Private Sub Menu_Dai_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_Dai.Click
         Form52_dai.ShowDialog(Me)
+        Form52_dai.Dispose()
     End Sub
 
     Private Sub Menu_Tin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_Tin.Click
         Form54_tin.ShowDialog(Me)
+        Form54_tin.Dispose()
     End Sub
 
     Private Sub Menu_Slist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_Slist.Click

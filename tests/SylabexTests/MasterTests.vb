@@ -10,6 +10,14 @@ Public Class MasterTests
         Return screen
     End Function
 
+    ''' <summary>Types into a cell as its user does: the cell becomes current, its editing control takes the text, the edit ends.</summary>
+    Private Shared Sub Type(ByVal grid As DataGridView, ByVal column As Integer, ByVal row As Integer, ByVal text As String)
+        grid.CurrentCell = grid(column, row)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = text
+        grid.EndEdit()
+    End Sub
+
     <Fact>
     Public Sub Item_registration_rewrites_the_master_from_the_grid()
         OpenGarden()
@@ -18,19 +26,50 @@ Public Class MasterTests
                    Dim screen As Form51_syo = Enter(Forms.Form51_syo, Forms.Form51_syo.DataGridView1, Forms.Form51_syo.Cmd_OK)
                    Dim grid As DataGridView = screen.DataGridView1
                    Assert.Equal(Saiencom.Syo_max + 50, grid.RowCount)
-                   grid(1, 0).Value = "春キャベツ"
-                   grid(0, 1).Value = ""
-                   grid(0, 9).Value = "4001"
-                   grid(1, 9).Value = "枝豆"
-                   grid(4, 9).Value = "12日"
+                   Type(grid, 1, 0, "春キャベツ")
+                   Type(grid, 0, 1, "")
+                   ' キュウリ (2003) takes 70 days; the leading number of what is typed is stored.
+                   Type(grid, 4, 5, "33x")
+                   Type(grid, 0, 9, "4001")
+                   Type(grid, 1, 9, "枝豆")
                    screen.Cmd_OK.PerformClick()
 
                    Assert.Equal({"1001", "1003", "2001", "2002", "2003", "3001", "3002", "3003", "4001"},
                                 Query("SELECT JANコード FROM 品名台帳 ORDER BY JANコード").Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
-                   Assert.Equal(12L, Query("SELECT 収穫日数 FROM 品名台帳 WHERE JANコード = '4001'")(0)(0))
+                   Assert.Equal(33L, Query("SELECT 収穫日数 FROM 品名台帳 WHERE JANコード = '2003'")(0)(0))
                    Assert.Equal("春キャベツ", Saiencom.Syo_Name_Rtn("1001"))
                    Assert.Equal("3 春キャベツ", Forms.Form2_Main.TreeView1.Nodes(0).Nodes(1).Nodes(0).Nodes(2).Text)
                    Assert.False(screen.Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A_row_saved_from_the_menu_is_stored_once_after_the_next_opening()
+        OpenGarden()
+
+        Ui.Run(Sub()
+                   ' The menu's screen is modal: once it shows, its grid is entered, worked and left with OK.
+                   Dim work As Action(Of Form51_syo) = Nothing
+                   Dim shown As New Timer With {.Interval = 50}
+                   AddHandler shown.Tick, Sub()
+                                              Dim screen As Form51_syo = Application.OpenForms.OfType(Of Form51_syo)().FirstOrDefault(Function(f) f.Visible)
+                                              If screen Is Nothing Then Return
+                                              shown.Stop()
+                                              screen.Cmd_OK.Focus()
+                                              screen.DataGridView1.Focus()
+                                              work(screen)
+                                              screen.Cmd_OK.PerformClick()
+                                          End Sub
+                   work = Sub(screen) Type(screen.DataGridView1, 0, screen.DataGridView1.RowCount - 1, "6001")
+                   shown.Start()
+                   Forms.Form2_Main.Menu_Syo.PerformClick()
+                   work = Sub(screen)
+                          End Sub
+                   shown.Start()
+                   Forms.Form2_Main.Menu_Syo.PerformClick()
+                   shown.Dispose()
+
+                   Assert.Equal(1L, Query("SELECT COUNT(*) FROM 品名台帳 WHERE JANコード = '6001'")(0)(0))
                End Sub)
     End Sub
 
@@ -55,8 +94,8 @@ Public Class MasterTests
 
         Ui.Run(Sub()
                    Dim screen As Form52_dai = Enter(Forms.Form52_dai, Forms.Form52_dai.DataGridView1, Forms.Form52_dai.Cmd_OK)
-                   screen.DataGridView1(0, 2).Value = ""
-                   screen.DataGridView1(1, 0).Value = "葉物"
+                   Type(screen.DataGridView1, 0, 2, "")
+                   Type(screen.DataGridView1, 1, 0, "葉物")
                    screen.Cmd_OK.PerformClick()
 
                    Assert.Equal({"1 葉物", "2 果菜類"}, Query("SELECT 大分類, 大分類名 FROM 大分類 ORDER BY 大分類").Cast(Of DataRow)().Select(Function(r) r(0) & " " & r(1)))
@@ -73,8 +112,9 @@ Public Class MasterTests
                    Dim grid As DataGridView = screen.DataGridView1
                    Assert.Equal(12 + 50, grid.RowCount)
                    Assert.Equal({"1", "1", "1", "2001"}, Enumerable.Range(1, 4).Select(Function(c) CStr(grid(c, 0).Value)))
-                   grid(4, 0).Value = "3002"
-                   grid(0, 1).Value = ""
+                   Type(grid, 4, 0, "3002")
+                   ' Clearing a section's 連番 deletes it.
+                   Type(grid, 0, 1, "")
                    Dim before As Bitmap = DirectCast(Forms.Form2_Main.Pic_Zu.Image, Bitmap)
                    screen.Cmd_OK.PerformClick()
 
