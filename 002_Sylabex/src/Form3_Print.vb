@@ -453,9 +453,10 @@ Public Class Form3_Print
                     wPaperKind = PaperKind.A3
             End Select
             ' The last matching entry wins. If the printer lists no size of that kind, the
-            ' previous paper size stays.
+            ' previous paper size stays. Mono lists a CUPS printer's ISO and JIS sizes as Custom,
+            ' under their names.
             For Each wPaperSize In PrintDocument1.PrinterSettings.PaperSizes
-                If wPaperSize.Kind = wPaperKind Then
+                If wPaperSize.Kind = wPaperKind Or wPaperSize.PaperName = Choose(Sw_Opt1 + 1, "B5 (JIS)", "A4", "B4 (JIS)", "A3") Then
                     PrintDocument1.DefaultPageSettings.PaperSize = wPaperSize
                 End If
             Next wPaperSize
@@ -526,6 +527,8 @@ Public Class Form3_Print
 
 
                 If result = DialogResult.OK Then
+                    ' Mono's preview leaves its own controller on the document; the printer needs the standard one.
+                    PrintDocument1.PrintController = New StandardPrintController
                     ' This raises PrintPage once per page until HasMorePages is False.
                     PrintDocument1.Print()
                 End If
@@ -657,6 +660,8 @@ Public Class Form3_Print
     Private Sub Print_Zuhyo_Rtn(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) _
                                                         Handles PrintDocument1.PrintPage
         Dim dyIx As Integer
+        ' Mono's printer places text in points, whatever the page unit: the printed page is drawn in points.
+        If TypeOf PrintDocument1.PrintController Is StandardPrintController Then e.Graphics.PageUnit = GraphicsUnit.Point
         If Hat_Select > 0 Then '各畑
             Chg_Mode_List()  ' 印刷カウント用の桁数をセットし直す
             ww_Hat_Sta = Hat_ix

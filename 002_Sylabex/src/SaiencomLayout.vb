@@ -128,6 +128,8 @@ Partial Module Saiencom
     Private Function Twips_Rtn(ByVal gr As Graphics) As Font
         If gr.PageUnit = GraphicsUnit.Display Then
             gr.ScaleTransform(100.0F / 1440, 100.0F / 1440)
+        ElseIf gr.PageUnit = GraphicsUnit.Point Then
+            gr.ScaleTransform(72.0F / 1440, 72.0F / 1440)
         Else
             gr.ScaleTransform(gr.DpiX / 1440, gr.DpiY / 1440)
         End If

@@ -33,6 +33,60 @@ Public Class PrintTests
         Return Forms.Form3_Print.Viewer1.Document.Lines.Select(Function(l) String.Join("|", l.Select(Function(c) c.Text))).ToArray()
     End Function
 
+    ''' <summary>The jobs the PDF printer that .ci/run sets up has completed.</summary>
+    Private Shared Function Completed_Jobs() As String()
+        Dim start As New ProcessStartInfo("lpstat", "-W completed -o PDF") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using lpstat As Process = Process.Start(start)
+            Dim output As String = lpstat.StandardOutput.ReadToEnd()
+            lpstat.WaitForExit()
+            Return output.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Print_after_a_preview_sends_each_plot_to_the_printer_on_the_chosen_paper()
+        OpenGarden()
+        Dim before As Integer = Completed_Jobs().Length
+        ' cups-pdf writes the PDF into the job owner's home, in PDF/.
+        Dim home As String = IO.File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(f) f(0) = Environment.UserName)(5)
+        Dim pdfs As New IO.DirectoryInfo(IO.Path.Combine(home, "PDF"))
+        Dim started As Date = Date.Now
+
+        Ui.Run(Sub()
+                   Dim screen As Form3_Print = Forms.Form3_Print
+                   screen.Show()
+                   screen.Opt_Zu1.Checked = True
+                   screen.Cbo_Gon.SelectedIndex = Saiencom.Hat_max + 1
+                   ' B4, landscape.
+                   screen.Opt1_2.Checked = True
+                   screen.Opt2_1.Checked = True
+                   screen.Cmd_PV.PerformClick()
+                   Application.DoEvents()
+                   ' OK in the print dialog, once it shows.
+                   Dim answer As New Timer With {.Interval = 50}
+                   AddHandler answer.Tick, Sub()
+                                               For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.Text = "Print").ToList()
+                                                   answer.Stop()
+                                                   DirectCast(dialog.AcceptButton, Button).PerformClick()
+                                               Next
+                                           End Sub
+                   answer.Start()
+                   screen.Cmd_PRT.PerformClick()
+                   answer.Dispose()
+               End Sub)
+
+        For wait As Integer = 1 To 100
+            If Completed_Jobs().Length > before Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.Equal(before + 1, Completed_Jobs().Length)
+        Dim pdf As IO.FileInfo = pdfs.GetFiles("*.pdf").Where(Function(p) p.LastWriteTime >= started.AddSeconds(-1)).Single()
+        Dim content As String = IO.File.ReadAllText(pdf.FullName, Text.Encoding.GetEncoding(28591))
+        Assert.Equal(Saiencom.Hat_max, Text.RegularExpressions.Regex.Matches(content, "/Type\s*/Page\b").Count)
+        ' JIS B4 (257 x 364 mm) across.
+        Assert.Contains("/MediaBox [0 0 1028 726]", content)
+    End Sub
+
     <Fact>
     Public Sub The_map_and_table_land_on_the_page_at_each_paper_size_and_orientation()
         OpenGarden()
