@@ -82,9 +82,7 @@ Public Class Form54_tin
         ' as an update.
         Sw_Tin_update = 0                        ' 数値更新に変わったのかを判定する様、クリア　
         DataGridView1.Focus()
-        ' Mono parses what is typed as the type of the cell's value and keeps the old number when the text is empty
-        ' or not a whole number. Held as text, each cell takes what is typed, as in Windows Forms.
-        For Each row As DataGridViewRow In DataGridView1.Rows : For Each cell As DataGridViewCell In row.Cells : cell.Value = cell.Value?.ToString() : Next : Next
+        Grid_Text_Rtn(DataGridView1)
         ' Mono starts editing the first cell before it is filled: show it its value, or leaving the grid blanks it.
         DataGridView1.RefreshEdit()
 

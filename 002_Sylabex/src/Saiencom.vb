@@ -962,6 +962,18 @@ Partial Module Saiencom
         End If
         Return strDef
     End Function
+    ''' <summary>
+    ''' Mono parses what is typed as the type of the cell's value and keeps the old number when the
+    ''' text is empty or not a whole number. Held as text, each cell takes what is typed, as in
+    ''' Windows Forms, and the registration screens' OK reads it with CNull and Val.
+    ''' </summary>
+    Public Sub Grid_Text_Rtn(ByVal grid As DataGridView)
+        For Each row As DataGridViewRow In grid.Rows
+            For Each cell As DataGridViewCell In row.Cells
+                cell.Value = cell.Value?.ToString()
+            Next cell
+        Next row
+    End Sub
     Function CNull(objHenkan As Object, strDef As Object) As Object
         'ヌルまたは空ならデフォルト文字列を返す
         If Not IsNothing(objHenkan) Then
