@@ -43,7 +43,8 @@ Namespace Excel
             End Using
         End Sub
 
-        Public Sub Close()
+        ''' <summary>The workbook is only written by SaveAs, so closing unsaved leaves no file.</summary>
+        Public Sub Close(Optional ByVal SaveChanges As Boolean = True)
         End Sub
     End Class
 

@@ -50,8 +50,9 @@ Public Class Form1_Open
         ' The count includes this process, so a value above 1 means another copy is already
         ' running.
         If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
-            MsgBox("このソフトを複数起動することはできません。", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.SystemModal Or MsgBoxStyle.MsgBoxSetForeground)
+            MsgBox("このソフトを複数起動することはできません。", MsgBoxStyle.Critical Or MsgBoxStyle.SystemModal Or MsgBoxStyle.MsgBoxSetForeground)
             Me.Close()
+            Exit Sub
         End If
 
         ' This fixed size overrides the designer's ClientSize.
@@ -213,8 +214,8 @@ Public Class Form1_Open
             ' ファイルを開いて、場所情報を取得する
             Try
 
-                ' Any failure here skips the file silently: it cannot be opened, it has no 菜園台帳
-                ' table, or the table is empty, in which case Rows(0) throws.
+                ' Any failure here closes the file and skips it silently: it cannot be opened, it
+                ' has no 菜園台帳 table, or the table is empty, in which case Rows(0) throws.
                 Saiencom.sqlDb(0) = New MDBDB.MDBDB(0, FileSys(Saiencom.i))
                 Call Saiencom.sqlDb(0).open(0)
                 Saiencom.strSQL = "SELECT * FROM 菜園台帳 ORDER BY 菜園"
@@ -236,6 +237,7 @@ Public Class Form1_Open
                 Saiencom.MdbTbl(Saiencom.Mdb_max).Uriba = Saiencom.UriNameW
 
             Catch ex As Exception
+                Call Saiencom.sqlDb(0).close(0)
             End Try
         Next
 
@@ -330,17 +332,16 @@ Public Class Form1_Open
         End If
         Cursor = Cursors.WaitCursor
 
-        ' Reg_Set_Rtn reads DB_File_Name as set by the list selection or New_Click, before it is
-        ' reassigned below.
+        ' Reg_Set_Rtn and the open below read DB_File_Name as set by the list selection or
+        ' New_Click, whose file may lie outside the data folder.
         Call Reg_Set_Rtn()
 
         'パス設定
         Call Path_Set_Rtn()
 
         '選択したﾃﾞｰﾀﾍﾞｰｽを開く
-        Saiencom.sqlDb(0) = New MDBDB.MDBDB(0, Saiencom.Sw_DatPath & Saiencom.DB_File_Name_Nm)
+        Saiencom.sqlDb(0) = New MDBDB.MDBDB(0, Saiencom.DB_File_Name)
         Saiencom.sqlDb(0).open(0)
-        Saiencom.DB_File_Name = Saiencom.Sw_DatPath & Saiencom.DB_File_Name_Nm
         Saiencom.NOW_FileName = Saiencom.DB_File_Name
 
         Saiencom.sqlDb(1) = New MDBDB.MDBDB(1, Saiencom.DB_File_Name)
@@ -512,8 +513,9 @@ Public Class Form1_Open
                 End If
             Next
 
-            g.Dispose()
         Catch ex As Exception
+        Finally
+            g.Dispose()
         End Try
     End Sub
 

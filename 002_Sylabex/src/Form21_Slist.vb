@@ -120,8 +120,11 @@ Public Class Form21_Slist
             ' that row's picture.
             ListView1.Items.Item(0).Selected = True
         Else
-            ' With no rows, JanStartW and JanEndW keep their previous values.
+            ' With no rows, JanStartW keeps its value; no end code marks this as the last page,
+            ' and no code is selected any more.
             ListView1.Items.Clear()
+            JanEndW = ""
+            JanCodeW = ""
         End If
         Txt_Sjan.Text = JanStartW
         datSet2 = Nothing
@@ -169,7 +172,8 @@ Public Class Form21_Slist
                     Dim w_Top As Long
                     Dim w_Left As Long
                     w_X = 0
-                    ' JanCodeW is set only here, so OK returns the code of the last selected row.
+                    ' JanCodeW is set here and cleared by a search that lists nothing, so OK
+                    ' returns the code of the last selected row.
                     JanCodeW = CNull(w_Jan, "")
                     strSQL = "SELECT * FROM 品名台帳 WHERE ＪＡＮコード = '" & Replace(JanCodeW, "'", "''") & "'"
                     datSet5 = New Data.DataSet("品名台帳")
@@ -223,6 +227,7 @@ Public Class Form21_Slist
             Next
 
             datSet5 = Nothing
+            br.Dispose()
             g.Dispose()
         Catch ex As Exception
 
@@ -342,6 +347,8 @@ Public Class Form21_Slist
         End If
         NameStartW = Txt_Name.Text
         Txt_Sjan.Text = "1"
+        ' Slot 0 of the history holds no page, so the search starts again from the top.
+        Slist_now = 0
         Cmd_Next_Click(sender, e)
     End Sub
 

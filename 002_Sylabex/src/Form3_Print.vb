@@ -63,7 +63,7 @@ Public Class Form3_Print
             Sw_Gyokan1 = GetSetting(REG_KEY, "SpPrint", "Gyokan1", "99")
             If Sw_Gyokan1 = 99 Then
                 SaveSetting(REG_KEY, "SpPrint", "Gyokan1", "3")
-                Sw_Gyokan1 = 0
+                Sw_Gyokan1 = 3
             End If
             Txt_Gyokan1.Text = Sw_Gyokan1
             ' The same inversion applies to line spacing: Value 0..10 maps to spacing 10..0, so
@@ -75,7 +75,7 @@ Public Class Form3_Print
             Sw_Gyokan2 = GetSetting(REG_KEY, "SpPrint", "Gyokan", "99")
             If Sw_Gyokan2 = 99 Then
                 SaveSetting(REG_KEY, "SpPrint", "Gyokan", "3")
-                Sw_Gyokan2 = 0
+                Sw_Gyokan2 = 3
             End If
             Txt_Gyokan.Text = Sw_Gyokan2
             VSc_G_updown.Value = 10 - Sw_Gyokan2
@@ -204,6 +204,8 @@ Public Class Form3_Print
             cbo_Pg_big.SelectedIndex = 2
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            MessageBox.Show(ErrorMessage(ex), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -223,7 +225,11 @@ Public Class Form3_Print
             ww_FontNum = 1
         End If
 
-        ' fntX uses the print font size; the display size is only stored here.
+        ' fntX uses the print font size; the display size is only stored here. The fonts of the
+        ' last call are released first.
+        For Each wFont As Font In {fnt, fnt9, fnt11, fnt14, fnt16, fntX}
+            If wFont IsNot Nothing Then wFont.Dispose()
+        Next
         fnt = New System.Drawing.Font(C_Font_Name, 6)
         fnt9 = New System.Drawing.Font(C_Font_Name, 9)
         fnt11 = New System.Drawing.Font(C_Font_Name, 11)
@@ -303,6 +309,8 @@ Public Class Form3_Print
         End If
         If Val(Txt_Bairitu.Text) > 200 Then
             Sw_Bairitu = 200
+        ElseIf Val(Txt_Bairitu.Text) < 10 Then
+            Sw_Bairitu = 10
         Else
             Sw_Bairitu = Txt_Bairitu.Text
         End If
@@ -310,6 +318,8 @@ Public Class Form3_Print
 
         If Val(Txt_Gyokan.Text) > 10 Then
             Sw_Gyokan2 = 10
+        ElseIf Val(Txt_Gyokan.Text) < 0 Then
+            Sw_Gyokan2 = 0
         Else
             Sw_Gyokan2 = Txt_Gyokan.Text
         End If
@@ -318,6 +328,8 @@ Public Class Form3_Print
 
         If Val(Txt_Gyokan1.Text) > 10 Then
             Sw_Gyokan1 = 10
+        ElseIf Val(Txt_Gyokan1.Text) < 0 Then
+            Sw_Gyokan1 = 0
         Else
             Sw_Gyokan1 = Txt_Gyokan1.Text
         End If
@@ -594,6 +606,7 @@ Public Class Form3_Print
             End With
 
         Catch ex As Exception
+            MessageBox.Show(ErrorMessage(ex), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -650,6 +663,7 @@ Public Class Form3_Print
             End With
 
         Catch ex As Exception
+            MessageBox.Show(ErrorMessage(ex), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

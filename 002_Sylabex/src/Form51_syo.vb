@@ -100,16 +100,11 @@ Public Class Form51_syo
 
                 'script---
                 sqlDb(1).BeginTransaction(1)
-                ' The delete is committed in its own transaction before the inserts begin, so it
-                ' stands even if an insert later throws.
+                ' The delete and the inserts share one transaction, so an insert that throws
+                ' leaves the table as it was.
                 strSQL = "DELETE FROM 品名台帳 "
                 sqlCmd = sqlDb(1).sqlExecute(1, strSQL)
                 sqlCmd.ExecuteNonQuery()
-                sqlDb(1).CommitTransaction(1)
-                'script---
-
-                'script---
-                sqlDb(1).BeginTransaction(1)
                 'script---
 
                 For intSyoCnt = 1 To DataGridView1.RowCount
@@ -174,6 +169,7 @@ Public Class Form51_syo
             Close()   '終了
 
         Catch ex As Exception
+            If sqlDb(1).TransactionState(1) Then sqlDb(1).RollbackTransaction(1)
             MessageBox.Show(ErrorMessage(ex), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         End Try

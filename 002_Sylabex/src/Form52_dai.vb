@@ -69,9 +69,6 @@ Public Class Form52_dai
                 sqlCmd = sqlDb(1).sqlExecute(1, strSQL)
                 sqlCmd.ExecuteNonQuery()
 
-                Call sqlDb(1).CommitTransaction(1)
-                Call sqlDb(1).BeginTransaction(1)
-
                 For i As Integer = 1 To DataGridView1.RowCount
                     ' An empty code cell reads as 999999 and the row is skipped, which is how
                     ' clearing a code deletes the row; a typed code of 999999 is skipped too.
@@ -111,6 +108,7 @@ Public Class Form52_dai
             Me.Close()
 
         Catch ex As Exception
+            If sqlDb(1).TransactionState(1) Then sqlDb(1).RollbackTransaction(1)
             MessageBox.Show(ErrorMessage(ex), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub

@@ -98,8 +98,6 @@ Public Class Form54_tin
                 strSQL = "DELETE FROM 区画台帳 "
                 sqlCmd = sqlDb(0).sqlExecute(0, strSQL)
                 sqlCmd.ExecuteNonQuery()
-                sqlDb(0).CommitTransaction(0)    '「コミット」
-                sqlDb(0).BeginTransaction(0)       '「トランザクション開始」
                 ' 各レコードを登録する（データグリッドから）
                 For i = 1 To DataGridView1.RowCount
                     ' Rows whose serial cell is blank or 0 are skipped, which is how a row is
@@ -162,6 +160,7 @@ Public Class Form54_tin
             SaveSetting(Saiencom.REG_KEY, "SpTin", "Left", Left)
             Me.Close()              ' 閉じる
         Catch ex As Exception
+            If sqlDb(0).TransactionState(0) Then sqlDb(0).RollbackTransaction(0)
             '--*** エラーメッセージ表示 ***
             MessageBox.Show(Saiencom.ErrorMessage(ex), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

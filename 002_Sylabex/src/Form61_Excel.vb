@@ -158,7 +158,7 @@ Public Class Form61_Excel
     Private Sub Cmd_exp_open_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_exp_open.Click
         Dim msg As Windows.Forms.DialogResult
 
-        OpenFileDialog1.Filter = "テキスト(.csv)|*.csv"
+        OpenFileDialog1.Filter = "エクセル(.xlsx;.xls)|*.xlsx;*.xls"
         OpenFileDialog1.FilterIndex = 1
 
         If Trim(Txt_exp_file.Text) <> "" Then
@@ -289,6 +289,8 @@ Public Class Form61_Excel
         Catch ex As Exception
             Call MsgBox("保存に失敗しました(Excelのバージョンが違います。オプションで指定してください。)", MsgBoxStyle.Exclamation, "エラー")
             Sw_Rc = 1
+            xlBk1.Close(SaveChanges:=False)
+            xlApp1.Quit()
         End Try
 
     End Sub
@@ -359,6 +361,8 @@ Public Class Form61_Excel
         Catch ex As Exception
             Call MsgBox("保存に失敗しました(Excelのバージョンが違います。オプションで指定してください。)", MsgBoxStyle.Exclamation, "エラー")
             Sw_Rc = 1
+            xlBk1.Close(SaveChanges:=False)
+            xlApp1.Quit()
         End Try
 
     End Sub
@@ -491,6 +495,8 @@ Public Class Form61_Excel
         Catch ex As Exception
             Call MsgBox("保存に失敗しました(Excelのバージョンが違います。オプションで指定してください。)", MsgBoxStyle.Exclamation, "エラー")
             Sw_Rc = 1
+            xlBk1.Close(SaveChanges:=False)
+            xlApp1.Quit()
         End Try
 
     End Sub
@@ -560,6 +566,8 @@ Public Class Form61_Excel
         Catch ex As Exception
             Call MsgBox("保存に失敗しました(Excelのバージョンが違います。オプションで指定してください。)", MsgBoxStyle.Exclamation, "エラー")
             Sw_Rc = 1
+            xlBk1.Close(SaveChanges:=False)
+            xlApp1.Quit()
         End Try
 
     End Sub
@@ -667,7 +675,7 @@ Public Class Form61_Excel
             Hat_no = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("畑番号")), 0)
             Kou_no = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("畝番号")), 0)
             Kuk_no = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("区画番号")), 0)
-            Jan_cod = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("Janコード")), 0)
+            Jan_cod = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("Janコード")), "")
 
             ' The first row only seeds the run fields. It then falls through to the match test
             ' below, which succeeds and counts it as face 1.
@@ -742,6 +750,8 @@ END_RTN:
         Catch ex As Exception
             Call MsgBox("保存に失敗しました(Excelが起動中であるか、Excelのバージョンが違います。)", MsgBoxStyle.Exclamation, "エラー")
             Sw_Rc = 1
+            xlBk1.Close(SaveChanges:=False)
+            xlApp1.Quit()
         End Try
         Exit Sub
 
@@ -903,6 +913,8 @@ KENSAKU:
         Catch ex As Exception
             Call MsgBox("保存に失敗しました(Excelが起動中であるか、Excelのバージョンが違います。)", MsgBoxStyle.Exclamation, "エラー")
             Sw_Rc = 1
+            xlBk1.Close(SaveChanges:=False)
+            xlApp1.Quit()
         End Try
 
     End Sub

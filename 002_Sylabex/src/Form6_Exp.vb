@@ -37,13 +37,17 @@ LndForm:
         Sw_Rc = 0
 
         ' There is no case for -1; the click handler rejects an unselected kind before this is
-        ' reached.
-        Select Case Cbo_exp.SelectedIndex
-            Case 0
-                Call Exp_Syo_Rtn()
-            Case 1
-                Call Exp_Dai_Rtn()
-        End Select
+        ' reached. A file that cannot be written sets the failure flag.
+        Try
+            Select Case Cbo_exp.SelectedIndex
+                Case 0
+                    Call Exp_Syo_Rtn()
+                Case 1
+                    Call Exp_Dai_Rtn()
+            End Select
+        Catch ex As Exception
+            Sw_Rc = 1
+        End Try
 
         Cursor = Cursors.Default
 
@@ -117,8 +121,8 @@ LndForm:
 
     Private Sub Cmd_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_OK.Click
 
-        SaveSetting(REG_KEY, "SpExp", "Top", CStr(Me.Top))
-        SaveSetting(REG_KEY, "SpExp", "Left", CStr(Me.Left))
+        SaveSetting(REG_KEY, "TmExp", "Top", CStr(Me.Top))
+        SaveSetting(REG_KEY, "TmExp", "Left", CStr(Me.Left))
 
         Me.Close()
 
@@ -145,15 +149,16 @@ LndForm:
         End If
 
         For j = 0 To datSet1.Tables("品名台帳").Rows.Count - 1
-            ' Text columns are wrapped in double quotes, while numeric columns are written bare.
-            Buf = """" & CNull(datSet1.Tables("品名台帳").Rows(j).Item("Janコード"), "") & """"
-            Buf = Buf & ",""" & CNull(datSet1.Tables("品名台帳").Rows(j).Item("品名"), "") & """"
-            Buf = Buf & ",""" & CNull(datSet1.Tables("品名台帳").Rows(j).Item("品名カナ"), "") & """"
+            ' Text columns are wrapped in double quotes, with their own quotes doubled, while
+            ' numeric columns are written bare.
+            Buf = """" & Replace(CNull(datSet1.Tables("品名台帳").Rows(j).Item("Janコード"), ""), """", """""") & """"
+            Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("品名台帳").Rows(j).Item("品名"), ""), """", """""") & """"
+            Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("品名台帳").Rows(j).Item("品名カナ"), ""), """", """""") & """"
             Buf = Buf & "," & CNull(datSet1.Tables("品名台帳").Rows(j).Item("大分類"), CInt(0))
             Buf = Buf & "," & CNull(datSet1.Tables("品名台帳").Rows(j).Item("収穫日数"), CInt(0))
             Buf = Buf & "," & CNull(datSet1.Tables("品名台帳").Rows(j).Item("連作間隔"), CInt(0))
             Buf = Buf & "," & CNull(datSet1.Tables("品名台帳").Rows(j).Item("提供"), CInt(0))
-            Buf = Buf & ",""" & CNull(datSet1.Tables("品名台帳").Rows(j).Item("コメント"), "") & """"
+            Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("品名台帳").Rows(j).Item("コメント"), ""), """", """""") & """"
             sw.WriteLine(Buf)
         Next
 
@@ -186,13 +191,13 @@ LndForm:
             Buf = CNull(datSet1.Tables("区画台帳").Rows(j).Item("畑番号"), CInt(0))
             Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("畝番号"), CInt(0))
             Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("区画番号"), CInt(0))
-            Buf = Buf & ",""" & CNull(datSet1.Tables("区画台帳").Rows(j).Item("Janコード"), "") & """"
+            Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("区画台帳").Rows(j).Item("Janコード"), ""), """", """""") & """"
             Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("開始日"), CInt(0))
             Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("終了日"), CInt(0))
             Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("連作間隔"), CInt(0))
-            Buf = Buf & ",""" & CNull(datSet1.Tables("区画台帳").Rows(j).Item("施肥"), "") & """"
-            Buf = Buf & ",""" & CNull(datSet1.Tables("区画台帳").Rows(j).Item("農薬"), "") & """"
-            Buf = Buf & ",""" & CNull(datSet1.Tables("区画台帳").Rows(j).Item("メモ"), "") & """"
+            Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("区画台帳").Rows(j).Item("施肥"), ""), """", """""") & """"
+            Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("区画台帳").Rows(j).Item("農薬"), ""), """", """""") & """"
+            Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("区画台帳").Rows(j).Item("メモ"), ""), """", """""") & """"
             sw.WriteLine(Buf)
         Next
 
@@ -222,7 +227,7 @@ LndForm:
 
         For j = 0 To datSet1.Tables("大分類").Rows.Count - 1
             Buf = CNull(datSet1.Tables("大分類").Rows(j).Item("大分類"), CInt(0))
-            Buf = Buf & ",""" & CNull(datSet1.Tables("大分類").Rows(j).Item("大分類名"), "") & """"
+            Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("大分類").Rows(j).Item("大分類名"), ""), """", """""") & """"
             sw.WriteLine(Buf)
         Next
 

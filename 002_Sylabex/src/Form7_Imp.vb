@@ -72,8 +72,8 @@ Public Class Form7_Imp
             Sw_Csv = 1
         End If
 
-        ' For .xls/.xlsx files the CSV routines are skipped, so only the reread runs. Sw_Rc stays
-        ' 0 and the success message is shown.
+        ' For .xls/.xlsx files the CSV routines are skipped, so only the reread runs. Sw_Rc is
+        ' set to 1, since nothing was read, and the error message is shown.
         If UCase(Strings.Right(Txt_imp_file.Text, 3)) = "XLS" Or UCase(Strings.Right(Txt_imp_file.Text, 4)) = "XLSX" Then
             wFn = 1
         Else
@@ -82,37 +82,49 @@ Public Class Form7_Imp
 
         Cursor = Cursors.WaitCursor
 
-        Cursor = Cursors.Default
         List1.Items.Clear()
         ' Sw_Rc is reset before each run, and the import routines set it to 2 when reading stops
-        ' early.
+        ' early, or to 1 when the file or the database fails. The buttons stay off while the
+        ' import lets other clicks through.
         Sw_Rc = 0
-        Select Case Cbo_imp.SelectedIndex
-            Case 0
-                '   CSVの場合
-                If wFn = 0 Then
-                    Call Csv_Syo_Rtn()
-                End If
+        Cmd_imp_Text.Enabled = False
+        Cmd_OK.Enabled = False
+        Try
+            Select Case Cbo_imp.SelectedIndex
+                Case 0
+                    '   CSVの場合
+                    If wFn = 0 Then
+                        Call Csv_Syo_Rtn()
+                    Else
+                        Sw_Rc = 1
+                    End If
 
-                ' This pauses before the master is reread. For example, ww_MdbTime 2 passes 2000.
-                Sleep(ww_MdbTime * 1000)
-                ' Read_Syo_Rtn is skipped once Syo_max reaches 10000, whereas the major-category
-                ' path always rereads.
-                If Syo_max < 10000 Then
-                    Call Read_Syo_Rtn()
-                End If
+                    ' This pauses before the master is reread. For example, ww_MdbTime 2 passes 2000.
+                    Sleep(ww_MdbTime * 1000)
+                    ' Read_Syo_Rtn is skipped once Syo_max reaches 10000, whereas the major-category
+                    ' path always rereads.
+                    If Syo_max < 10000 Then
+                        Call Read_Syo_Rtn()
+                    End If
 
-            Case 1
-                '   CSVの場合
-                If wFn = 0 Then
-                    Call Csv_Dai_Rtn()
-                End If
+                Case 1
+                    '   CSVの場合
+                    If wFn = 0 Then
+                        Call Csv_Dai_Rtn()
+                    Else
+                        Sw_Rc = 1
+                    End If
 
-                Sleep(ww_MdbTime * 1000)
+                    Sleep(ww_MdbTime * 1000)
 
-                Call Read_Dai_Rtn()
+                    Call Read_Dai_Rtn()
 
-        End Select
+            End Select
+        Catch ex As Exception
+            Sw_Rc = 1
+        End Try
+        Cmd_imp_Text.Enabled = True
+        Cmd_OK.Enabled = True
         Cursor = Cursors.Default
         If Sw_Rc = 0 Then
             MsgBox("終了しました｡", MsgBoxStyle.Information, "インポート")
@@ -154,119 +166,118 @@ Public Class Form7_Imp
         Dim wmode As Integer
         Dim ss As String
 
-        ' The delete is committed in its own transaction before the file is opened. If opening or
-        ' reading the file then fails, the table stays emptied.
-        If Sw_Csv <> 0 Then
-            sqlDb(1).BeginTransaction(1)
-            strSQL = "DELETE FROM 品名台帳 "
-            sqlCmd = sqlDb(1).sqlExecute(1, strSQL)
-            sqlCmd.ExecuteNonQuery()
-            sqlDb(1).CommitTransaction(1)
-            List1.Items.Clear()
-            wrecCnt = 0
-        End If
-
         '===>V6.0.4 Str
         '   指定ファイル名をセット
         Dim fname As String = Txt_imp_file.Text
         '   読込用ファイルをオープン
-        Dim sr As New IO.StreamReader(fname, Encoding.GetEncoding("Shift_JIS"))
-        '===>V6.0.4 End
+        ' The file is opened before the delete, so a file that cannot be opened leaves the table
+        ' as it was. It is closed however the import ends.
+        Using sr As New IO.StreamReader(fname, Encoding.GetEncoding("Shift_JIS"))
+            '===>V6.0.4 End
 
-        Do While sr.Peek >= 0
-            ' The count includes heading lines, so the numbers in the messages match physical
-            ' lines in the file.
-            wrecCnt = wrecCnt + 1
-            wmode = 0
-
-            Buf = sr.ReadLine()
-            Call Csv_Henkan()
-            System.Console.WriteLine("■read_csv■" & Buf & ON_text(1))
-            ' An empty first field stops reading the whole file and sets Sw_Rc = 2, so the final
-            ' message reports an error. Lines before it have already been written and stay
-            ' written.
-            If Trim(ON_text(1)) = "" Then
-                Sw_Rc = 2       '入力エラー
-                Exit Do
-            End If
-            ' A first field containing any double-byte character needs more Shift_JIS bytes than
-            ' characters, so the line is reported as a heading and nothing is written for it. For
-            ' example, "品名" is 2 characters but 4 bytes.
-            If System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(ON_text(1)) <> Len(ON_text(1)) Then
-                ss = "第" & wrecCnt & "行目 見出し項目です"
-                List1.Items.Add(ss)
-                wmode = 3
-            Else
-                If Len(ON_text(1)) > 0 And Len(ON_text(1)) <= 13 Then
-                    '   OK =無処理
-                Else
-                    ss = "第" & wrecCnt & "行目" & "[ＪＡＮコード]" & Chr(34) & ON_text(1) & Chr(34) & "桁数の誤り"
-                    List1.Items.Add(ss)
-                    wmode = 1
-                End If
-                If Len(ON_text(2)) > 0 And Len(ON_text(2)) <= 50 Then
-                    '   OK =無処理
-                Else
-                    ss = "第" & wrecCnt & "行目" & "[品名]" & Chr(34) & ON_text(2) & Chr(34) & "桁数の誤り"
-                    List1.Items.Add(ss)
-                    wmode = 1
-                End If
-            End If
-            If wmode = 0 Then
-                ' The JAN code decides between update and insert. If the file repeats a code, the
-                ' later line overwrites the row inserted by the earlier one, even after a full
-                ' delete.
-                strSQL = "SELECT * FROM 品名台帳 WHERE Janコード = '" & SqlStr(ON_text(1)) & "'"
-                datSet1 = New DataSet("品名台帳")
-                datSet1 = sqlDb(1).datasetFetch(1, strSQL, datSet1, "品名台帳")
-                If datSet1.Tables("品名台帳").Rows.Count > 0 Then
-                    strSQL = "UPDATE 品名台帳 SET "
-                    ' Names pass the check up to 50 characters but are stored as their first 48. A
-                    ' 50-character name therefore loses its last 2 characters.
-                    strSQL = strSQL & " 品名 = '" & SqlStr(CNull(Strings.Left(ON_text(2), 48), " ")) & "',"
-                    strSQL = strSQL & " 品名カナ = '" & SqlStr(CNull(Strings.Left(ON_text(3), 48), " ")) & "',"
-                    ' Val returns 0 for text that does not start with a number, and it stops at
-                    ' the first non-numeric character, so "12kg" stores 12.
-                    strSQL = strSQL & " 大分類 = " & Val(ON_text(4)) & ","
-                    strSQL = strSQL & " 収穫日数 = " & Val(ON_text(5)) & ","
-                    strSQL = strSQL & " 連作間隔 = " & Val(ON_text(6)) & ","
-                    strSQL = strSQL & " 提供 = " & Val(ON_text(7)) & ","
-                    strSQL = strSQL & " コメント = '" & SqlStr(CNull(ON_text(8), " ")) & "'"
-                    strSQL = strSQL & "  WHERE Janコード = '" & SqlStr(ON_text(1)) & "'"
-                Else
-                    strSQL = "INSERT INTO 品名台帳 ("
-                    strSQL = strSQL & "Janコード,"
-                    strSQL = strSQL & "品名,"
-                    strSQL = strSQL & "品名カナ,"
-                    strSQL = strSQL & "大分類,"
-                    strSQL = strSQL & "収穫日数,"
-                    strSQL = strSQL & "連作間隔,"
-                    strSQL = strSQL & "提供,"
-                    strSQL = strSQL & "コメント"
-                    strSQL = strSQL & ") VALUES ('"
-                    strSQL = strSQL & SqlStr(ON_text(1)) & "',"
-                    strSQL = strSQL & "'" & SqlStr(CNull(Strings.Left(ON_text(2), 48), " ")) & "',"
-                    strSQL = strSQL & "'" & SqlStr(CNull(Strings.Left(ON_text(3), 48), " ")) & "',"
-                    strSQL = strSQL & Val(ON_text(4)) & ","
-                    strSQL = strSQL & Val(ON_text(5)) & ","
-                    strSQL = strSQL & Val(ON_text(6)) & ","
-                    strSQL = strSQL & Val(ON_text(7)) & ","
-                    strSQL = strSQL & "'" & SqlStr(CNull(ON_text(8), " ")) & "'"
-                    strSQL = strSQL & ")"
-                End If
+            If Sw_Csv <> 0 Then
+                sqlDb(1).BeginTransaction(1)
+                strSQL = "DELETE FROM 品名台帳 "
                 sqlCmd = sqlDb(1).sqlExecute(1, strSQL)
                 sqlCmd.ExecuteNonQuery()
-                datSet1 = Nothing
+                sqlDb(1).CommitTransaction(1)
+                List1.Items.Clear()
+                wrecCnt = 0
             End If
-            ' Every line read is listed, including headings and lines with errors, so the list
-            ' shows the whole file up to the point where reading stopped.
-            List1.Items.Add(Buf)
-            ' This repaints the list during long imports, and it also lets other clicks on this
-            ' form be handled mid-import.
-            System.Windows.Forms.Application.DoEvents()
-        Loop
 
-        sr.Close()
+            Do While sr.Peek >= 0
+                ' The count includes heading lines, so the numbers in the messages match physical
+                ' lines in the file.
+                wrecCnt = wrecCnt + 1
+                wmode = 0
+
+                Buf = sr.ReadLine()
+                Call Csv_Henkan()
+                System.Console.WriteLine("■read_csv■" & Buf & ON_text(1))
+                ' An empty first field stops reading the whole file and sets Sw_Rc = 2, so the final
+                ' message reports an error. Lines before it have already been written and stay
+                ' written.
+                If Trim(ON_text(1)) = "" Then
+                    Sw_Rc = 2       '入力エラー
+                    Exit Do
+                End If
+                ' A first field containing any double-byte character needs more Shift_JIS bytes than
+                ' characters, so the line is reported as a heading and nothing is written for it. For
+                ' example, "品名" is 2 characters but 4 bytes.
+                If System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(ON_text(1)) <> Len(ON_text(1)) Then
+                    ss = "第" & wrecCnt & "行目 見出し項目です"
+                    List1.Items.Add(ss)
+                    wmode = 3
+                Else
+                    If Len(ON_text(1)) > 0 And Len(ON_text(1)) <= 13 Then
+                        '   OK =無処理
+                    Else
+                        ss = "第" & wrecCnt & "行目" & "[ＪＡＮコード]" & Chr(34) & ON_text(1) & Chr(34) & "桁数の誤り"
+                        List1.Items.Add(ss)
+                        wmode = 1
+                    End If
+                    If Len(ON_text(2)) > 0 And Len(ON_text(2)) <= 50 Then
+                        '   OK =無処理
+                    Else
+                        ss = "第" & wrecCnt & "行目" & "[品名]" & Chr(34) & ON_text(2) & Chr(34) & "桁数の誤り"
+                        List1.Items.Add(ss)
+                        wmode = 1
+                    End If
+                End If
+                If wmode = 0 Then
+                    ' The JAN code decides between update and insert. If the file repeats a code, the
+                    ' later line overwrites the row inserted by the earlier one, even after a full
+                    ' delete.
+                    strSQL = "SELECT * FROM 品名台帳 WHERE Janコード = '" & SqlStr(ON_text(1)) & "'"
+                    datSet1 = New DataSet("品名台帳")
+                    datSet1 = sqlDb(1).datasetFetch(1, strSQL, datSet1, "品名台帳")
+                    If datSet1.Tables("品名台帳").Rows.Count > 0 Then
+                        strSQL = "UPDATE 品名台帳 SET "
+                        ' Names are stored up to the 50 characters the check allows.
+                        strSQL = strSQL & " 品名 = '" & SqlStr(CNull(Strings.Left(ON_text(2), 50), " ")) & "',"
+                        strSQL = strSQL & " 品名カナ = '" & SqlStr(CNull(Strings.Left(ON_text(3), 48), " ")) & "',"
+                        ' Val returns 0 for text that does not start with a number, and it stops at
+                        ' the first non-numeric character, so "12kg" stores 12.
+                        strSQL = strSQL & " 大分類 = " & Val(ON_text(4)) & ","
+                        strSQL = strSQL & " 収穫日数 = " & Val(ON_text(5)) & ","
+                        strSQL = strSQL & " 連作間隔 = " & Val(ON_text(6)) & ","
+                        strSQL = strSQL & " 提供 = " & Val(ON_text(7)) & ","
+                        strSQL = strSQL & " コメント = '" & SqlStr(CNull(ON_text(8), " ")) & "'"
+                        strSQL = strSQL & "  WHERE Janコード = '" & SqlStr(ON_text(1)) & "'"
+                    Else
+                        strSQL = "INSERT INTO 品名台帳 ("
+                        strSQL = strSQL & "Janコード,"
+                        strSQL = strSQL & "品名,"
+                        strSQL = strSQL & "品名カナ,"
+                        strSQL = strSQL & "大分類,"
+                        strSQL = strSQL & "収穫日数,"
+                        strSQL = strSQL & "連作間隔,"
+                        strSQL = strSQL & "提供,"
+                        strSQL = strSQL & "コメント"
+                        strSQL = strSQL & ") VALUES ('"
+                        strSQL = strSQL & SqlStr(ON_text(1)) & "',"
+                        strSQL = strSQL & "'" & SqlStr(CNull(Strings.Left(ON_text(2), 50), " ")) & "',"
+                        strSQL = strSQL & "'" & SqlStr(CNull(Strings.Left(ON_text(3), 48), " ")) & "',"
+                        strSQL = strSQL & Val(ON_text(4)) & ","
+                        strSQL = strSQL & Val(ON_text(5)) & ","
+                        strSQL = strSQL & Val(ON_text(6)) & ","
+                        strSQL = strSQL & Val(ON_text(7)) & ","
+                        strSQL = strSQL & "'" & SqlStr(CNull(ON_text(8), " ")) & "'"
+                        strSQL = strSQL & ")"
+                    End If
+                    sqlCmd = sqlDb(1).sqlExecute(1, strSQL)
+                    sqlCmd.ExecuteNonQuery()
+                    datSet1 = Nothing
+                End If
+                ' Every line read is listed, including headings and lines with errors, so the list
+                ' shows the whole file up to the point where reading stopped.
+                List1.Items.Add(Buf)
+                ' This repaints the list during long imports, and it also lets other clicks on this
+                ' form be handled mid-import.
+                System.Windows.Forms.Application.DoEvents()
+            Loop
+
+        End Using
 
     End Sub
     ''' <summary>
@@ -281,80 +292,80 @@ Public Class Form7_Imp
         '   指定ファイル名をセット
         Dim fname As String = Txt_imp_file.Text
         '   読込用ファイルをオープン
-        Dim sr As New IO.StreamReader(fname, Encoding.GetEncoding("Shift_JIS"))
-        '===>V6.0.4 End
+        Using sr As New IO.StreamReader(fname, Encoding.GetEncoding("Shift_JIS"))
+            '===>V6.0.4 End
 
 
-        If Sw_Csv <> 0 Then
-            sqlDb(1).BeginTransaction(1)
-            strSQL = "DELETE FROM 大分類 "
-            sqlCmd = sqlDb(1).sqlExecute(1, strSQL)
-            sqlCmd.ExecuteNonQuery()
-            sqlDb(1).CommitTransaction(1)
-            List1.Items.Clear()
-            wrecCnt = 0
-        End If
-
-        Do While sr.Peek >= 0
-            wrecCnt = wrecCnt + 1
-            wmode = 0
-
-            Buf = sr.ReadLine()
-            Call Csv_Henkan()
-            System.Console.WriteLine("■read_csv■" & Buf & ON_text(1))
-            If Trim(ON_text(1)) = "" Then
-                Sw_Rc = 2       '入力エラー
-                Exit Do
-            End If
-            If System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(ON_text(1)) <> Len(ON_text(1)) Then
-                ss = "第" & wrecCnt & "行目 見出し項目です"
-                List1.Items.Add(ss)
-                wmode = 3
-            Else
-                If Len(ON_text(1)) > 0 And Len(ON_text(1)) <= 8 Then
-                    '   OK =無処理
-                Else
-                    ss = "第" & wrecCnt & "行目" & "[大分類コード]" & Chr(34) & ON_text(1) & Chr(34) & "桁数の誤り"
-                    List1.Items.Add(ss)
-                    wmode = 1
-                End If
-                If Len(ON_text(2)) > 0 And Len(ON_text(2)) <= 50 Then
-                    '   OK =無処理
-                Else
-                    ss = "第" & wrecCnt & "行目" & "[大分類名]" & Chr(34) & ON_text(2) & Chr(34) & "桁数の誤り"
-                    List1.Items.Add(ss)
-                    wmode = 1
-                End If
-            End If
-            ' The code must also be numerically 1 to 99,999,999, which is the largest 8-digit
-            ' value. A non-numeric code gives Val 0, so the line is skipped without a message but
-            ' is still listed.
-            If wmode = 0 And Val(ON_text(1)) >= 1 And Val(ON_text(1)) < 100000000 Then
-                strSQL = "SELECT * FROM 大分類 WHERE 大分類 = " & Val(ON_text(1))
-                datSet2 = New DataSet("大分類")
-                datSet2 = sqlDb(1).datasetFetch(1, strSQL, datSet2, "大分類")
-                If datSet2.Tables("大分類").Rows.Count > 0 Then
-                    strSQL = "UPDATE 大分類 SET "
-                    strSQL = strSQL & " 大分類名 = '" & SqlStr(CNull(ON_text(2), " ")) & "'"
-                    strSQL = strSQL & "  WHERE 大分類 = " & Val(ON_text(1))
-                Else
-                    strSQL = "INSERT INTO 大分類 ("
-                    strSQL = strSQL & "大分類,"
-                    strSQL = strSQL & "大分類名"
-                    strSQL = strSQL & ") VALUES ("
-                    strSQL = strSQL & Val(ON_text(1)) & ","
-                    strSQL = strSQL & "'" & SqlStr(CNull(ON_text(2), " ")) & "'"
-                    strSQL = strSQL & ")"
-                End If
+            If Sw_Csv <> 0 Then
+                sqlDb(1).BeginTransaction(1)
+                strSQL = "DELETE FROM 大分類 "
                 sqlCmd = sqlDb(1).sqlExecute(1, strSQL)
                 sqlCmd.ExecuteNonQuery()
-                datSet2 = Nothing
+                sqlDb(1).CommitTransaction(1)
+                List1.Items.Clear()
+                wrecCnt = 0
             End If
-            List1.Items.Add(Buf)
-            System.Windows.Forms.Application.DoEvents()
-        Loop
 
-        sr.Close()
+            Do While sr.Peek >= 0
+                wrecCnt = wrecCnt + 1
+                wmode = 0
+
+                Buf = sr.ReadLine()
+                Call Csv_Henkan()
+                System.Console.WriteLine("■read_csv■" & Buf & ON_text(1))
+                If Trim(ON_text(1)) = "" Then
+                    Sw_Rc = 2       '入力エラー
+                    Exit Do
+                End If
+                If System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(ON_text(1)) <> Len(ON_text(1)) Then
+                    ss = "第" & wrecCnt & "行目 見出し項目です"
+                    List1.Items.Add(ss)
+                    wmode = 3
+                Else
+                    If Len(ON_text(1)) > 0 And Len(ON_text(1)) <= 8 Then
+                        '   OK =無処理
+                    Else
+                        ss = "第" & wrecCnt & "行目" & "[大分類コード]" & Chr(34) & ON_text(1) & Chr(34) & "桁数の誤り"
+                        List1.Items.Add(ss)
+                        wmode = 1
+                    End If
+                    If Len(ON_text(2)) > 0 And Len(ON_text(2)) <= 50 Then
+                        '   OK =無処理
+                    Else
+                        ss = "第" & wrecCnt & "行目" & "[大分類名]" & Chr(34) & ON_text(2) & Chr(34) & "桁数の誤り"
+                        List1.Items.Add(ss)
+                        wmode = 1
+                    End If
+                End If
+                ' The code must also be numerically 1 to 99,999,999, which is the largest 8-digit
+                ' value. A non-numeric code gives Val 0, so the line is skipped without a message but
+                ' is still listed.
+                If wmode = 0 And Val(ON_text(1)) >= 1 And Val(ON_text(1)) < 100000000 Then
+                    strSQL = "SELECT * FROM 大分類 WHERE 大分類 = " & Val(ON_text(1))
+                    datSet2 = New DataSet("大分類")
+                    datSet2 = sqlDb(1).datasetFetch(1, strSQL, datSet2, "大分類")
+                    If datSet2.Tables("大分類").Rows.Count > 0 Then
+                        strSQL = "UPDATE 大分類 SET "
+                        strSQL = strSQL & " 大分類名 = '" & SqlStr(CNull(ON_text(2), " ")) & "'"
+                        strSQL = strSQL & "  WHERE 大分類 = " & Val(ON_text(1))
+                    Else
+                        strSQL = "INSERT INTO 大分類 ("
+                        strSQL = strSQL & "大分類,"
+                        strSQL = strSQL & "大分類名"
+                        strSQL = strSQL & ") VALUES ("
+                        strSQL = strSQL & Val(ON_text(1)) & ","
+                        strSQL = strSQL & "'" & SqlStr(CNull(ON_text(2), " ")) & "'"
+                        strSQL = strSQL & ")"
+                    End If
+                    sqlCmd = sqlDb(1).sqlExecute(1, strSQL)
+                    sqlCmd.ExecuteNonQuery()
+                    datSet2 = Nothing
+                End If
+                List1.Items.Add(Buf)
+                System.Windows.Forms.Application.DoEvents()
+            Loop
+
+        End Using
 
     End Sub
     Private Sub Csv_Tin_Rtn()

@@ -1562,8 +1562,8 @@ Partial Module Saiencom
                 HatTbl(i).Dansuu = CNull(datSet1.Tables("畑台帳").Rows(j).Item("畝数"), 0)
             End If
         Next j
-        ' Hat_max is the full row count, while only the first 30 rows are stored in HatTbl.
-        Hat_max = datSet1.Tables("畑台帳").Rows.Count
+        ' Only the first 30 rows are stored in HatTbl, so Hat_max counts at most 30.
+        Hat_max = Math.Min(datSet1.Tables("畑台帳").Rows.Count, 30)
         datSet1 = Nothing
 
     End Sub
@@ -2016,6 +2016,8 @@ Partial Module Saiencom
         strSQL = "SELECT * FROM 品名台帳 WHERE ＪＡＮコード = '" & Replace(ww_jan, "'", "''") & "'"
         datSet2 = New DataSet("品名台帳")
         datSet2 = sqlDb(1).datasetFetch(1, strSQL, datSet2, "品名台帳")
+        ' An item that is not in the master has no name lines; its dates follow line 1.
+        j = 1
         If datSet2.Tables("品名台帳").Rows.Count > 0 Then
             If Sw_Hin_Gyo < 1 Then
                 Sw_Hin_Gyo = 0
@@ -2023,7 +2025,6 @@ Partial Module Saiencom
             If Sw_Hin_Gyo > 8 Then
                 Sw_Hin_Gyo = 8
             End If
-            j = 1
             Bufx = CNull(datSet2.Tables("品名台帳").Rows(0).Item("品名"), "")
 
             k = 0

@@ -60,6 +60,47 @@ Public Class CsvTests
     End Sub
 
     <Fact>
+    Public Sub Export_doubles_the_quotes_in_a_text_and_a_file_that_cannot_be_written_fails()
+        OpenGarden()
+
+        Ui.Run(Sub()
+                   Saiencom.sqlDb(1).sqlExecute(1, "UPDATE 品名台帳 SET 品名 = '5""玉' WHERE JANコード = '1001'").ExecuteNonQuery()
+                   Dim screen As Form6_Exp = Forms.Form6_Exp
+                   screen.Show()
+                   screen.Cbo_exp.SelectedIndex = 0
+                   screen.Cmd_exp_Text.PerformClick()
+                   Assert.Equal("""1001"",""5""""玉"",""キャベツ"",1,90,2,0,""寒さに強い""", IO.File.ReadAllLines(DataDir & "Hinmei.CSV", ShiftJis)(1))
+
+                   screen.Txt_exp_file.Text = IO.Path.GetFullPath("none/Hinmei.CSV")
+                   screen.Cmd_exp_Text.PerformClick()
+                   Assert.Equal({"正常終了しました｡", "エクスポートに失敗しました！"}, Ui.Shown)
+                   Assert.Equal(Cursors.Default, screen.Cursor)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A_file_that_cannot_be_opened_leaves_the_items_and_a_click_meanwhile_waits()
+        IO.File.WriteAllLines("items.csv", {"""4001"",""枝豆""", """4002"",""空豆"""}, ShiftJis)
+        OpenGarden()
+
+        Ui.Run(Sub()
+                   ' Another program holds the file.
+                   Using held As New IO.FileStream("items.csv", IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None)
+                       Import(0, IO.Path.GetFullPath("items.csv"), True)
+                   End Using
+                   Assert.Equal(9L, Query("SELECT COUNT(*) FROM 品名台帳")(0)(0))
+                   Assert.Equal({"エラーがありました！"}, Ui.Shown)
+
+                   ' A second click on the import while it runs is not taken.
+                   Dim screen As Form7_Imp = Forms.Form7_Imp
+                   screen.BeginInvoke(New Action(AddressOf screen.Cmd_imp_Text.PerformClick))
+                   Assert.Equal(2, Import(0, IO.Path.GetFullPath("items.csv"), True).Length)
+                   Assert.Equal({"エラーがありました！", "終了しました｡"}, Ui.Shown)
+                   Assert.Equal(2L, Query("SELECT COUNT(*) FROM 品名台帳")(0)(0))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Headings_and_fields_of_the_wrong_length_are_listed_and_skipped()
         IO.File.WriteAllLines("items.csv", {"""Janコード"",""品名""", """12345678901234"",""長い""", """4001"",""枝豆"",""エダマメ"",2,80,2,0,""""", """4002"","""""}, ShiftJis)
         OpenGarden()

@@ -104,6 +104,33 @@ Public Class MasterTests
     End Sub
 
     <Fact>
+    Public Sub A_save_that_fails_leaves_each_register_as_it_was()
+        OpenGarden()
+
+        Ui.Run(Sub()
+                   ' A first code that is no number fails as its row is written.
+                   Dim item As Form51_syo = Enter(Forms.Form51_syo, Forms.Form51_syo.DataGridView1, Forms.Form51_syo.Cmd_OK)
+                   Type(item.DataGridView1, 0, 0, "x")
+                   item.Cmd_OK.PerformClick()
+                   Assert.True(item.Visible)
+                   Assert.Equal(9L, Query("SELECT COUNT(*) FROM 品名台帳")(0)(0))
+                   item.Close()
+
+                   Dim kind As Form52_dai = Enter(Forms.Form52_dai, Forms.Form52_dai.DataGridView1, Forms.Form52_dai.Cmd_OK)
+                   Type(kind.DataGridView1, 0, 0, "x")
+                   kind.Cmd_OK.PerformClick()
+                   Assert.Equal(3L, Query("SELECT COUNT(*) FROM 大分類")(0)(0))
+                   kind.Close()
+
+                   Dim section As Form54_tin = Enter(Forms.Form54_tin, Forms.Form54_tin.DataGridView1, Forms.Form54_tin.Cmd_OK)
+                   Type(section.DataGridView1, 0, 0, "x")
+                   section.Cmd_OK.PerformClick()
+                   Assert.Equal(12L, Query("SELECT COUNT(*) FROM 区画台帳", 0)(0)(0))
+                   Assert.Equal(3, Ui.Shown.Count)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Section_registration_rewrites_the_sections_and_the_main_screen_shows_them()
         OpenGarden()
 
@@ -199,6 +226,10 @@ Public Class VegetableListTests
                    screen.Txt_Name.Text = "ン"
                    screen.Cmd_Serch2.PerformClick()
                    Assert.Equal({"3001 ダイコン", "3002 ニンジン"}, Listed())
+                   ' Another search starts again from the top.
+                   screen.Txt_Name.Text = "キャ"
+                   screen.Cmd_Serch2.PerformClick()
+                   Assert.Equal({"1001 キャベツ"}, Listed())
                End Sub)
     End Sub
 End Class

@@ -123,6 +123,24 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub A_section_whose_vegetable_is_not_listed_shows_its_dates_in_the_map()
+        Dim garden As New MDBDB.MDBDB(0, DataDir & "菜園プラン見本.mdb")
+        garden.open(0)
+        garden.sqlExecute(0, "INSERT INTO 品名台帳 (JANコード, 品名) VALUES ('9001', '名前がとても長い野菜で三行にわたって書かれる品種の名前です')").ExecuteNonQuery()
+        garden.sqlExecute(0, "UPDATE 区画台帳 SET JANコード = '9001' WHERE 畑番号 = 1 AND 畝番号 = 3 AND 区画番号 = 1").ExecuteNonQuery()
+        garden.sqlExecute(0, "UPDATE 区画台帳 SET JANコード = '9999' WHERE 畑番号 = 1 AND 畝番号 = 3 AND 区画番号 = 2").ExecuteNonQuery()
+        garden.close(0)
+        OpenGarden()
+
+        Ui.Run(Sub()
+                   Forms.Form3_Print.Show()
+                   ' 東の畑's map ends with that section, after one whose name takes several lines.
+                   Preview(Forms.Form3_Print.Opt_Zu1, 1)
+                   Assert.Equal({"", "", "25/08/01", "25/11/20", ""}, Saiencom.ww_Hinmei.Take(5))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub The_print_scale_fits_a_plot_and_its_table_on_the_paper()
         OpenGarden()
 
@@ -191,6 +209,16 @@ Public Class PrintTests
                    screen.Show()
                    Assert.True(screen.Opt1_3.Checked AndAlso screen.Opt2_1.Checked AndAlso screen.Opt3_4.Checked)
                    Assert.Equal({"150", "3"}, {screen.Txt_Bairitu.Text, screen.Txt_KikanY.Text})
+
+                   ' A zoom below 10 % and a spacing below 0 are kept at the bars' ends.
+                   screen.Txt_Bairitu.Text = "5"
+                   screen.Txt_Gyokan.Text = "-1"
+                   screen.Cmd_Can.PerformClick()
+                   screen = Forms.Form3_Print
+                   screen.Show()
+                   Assert.Equal({"10", "0"}, {screen.Txt_Bairitu.Text, screen.Txt_Gyokan.Text})
+                   Assert.Equal(10, screen.cbo_Pg_big.Items.Count)
+                   Assert.Empty(Ui.Shown)
                End Sub)
     End Sub
 End Class
