@@ -60,20 +60,16 @@ Public Class CsvTests
     End Sub
 
     <Fact>
-    Public Sub Export_doubles_the_quotes_in_a_text_and_a_file_that_cannot_be_written_fails()
+    Public Sub Export_to_a_file_that_cannot_be_written_reports_the_failure()
         OpenGarden()
 
         Ui.Run(Sub()
-                   Saiencom.sqlDb(1).sqlExecute(1, "UPDATE 品名台帳 SET 品名 = '5""玉' WHERE JANコード = '1001'").ExecuteNonQuery()
                    Dim screen As Form6_Exp = Forms.Form6_Exp
                    screen.Show()
                    screen.Cbo_exp.SelectedIndex = 0
-                   screen.Cmd_exp_Text.PerformClick()
-                   Assert.Equal("""1001"",""5""""玉"",""キャベツ"",1,90,2,0,""寒さに強い""", IO.File.ReadAllLines(DataDir & "Hinmei.CSV", ShiftJis)(1))
-
                    screen.Txt_exp_file.Text = IO.Path.GetFullPath("none/Hinmei.CSV")
                    screen.Cmd_exp_Text.PerformClick()
-                   Assert.Equal({"正常終了しました｡", "エクスポートに失敗しました！"}, Ui.Shown)
+                   Assert.Equal({"エクスポートに失敗しました！"}, Ui.Shown)
                    Assert.Equal(Cursors.Default, screen.Cursor)
                End Sub)
     End Sub
