@@ -522,7 +522,7 @@ Public Class Form1_Open
     Private Sub New_Click()
         '新しいデータベースを作成する
         Dim TestData, SQL, NewDBFileName As String
-        Dim Nonce As DialogResult
+        Dim result As DialogResult
         Dim FileSucc As Integer
 
         '雛形ファイルの位置を指定する
@@ -561,9 +561,9 @@ Public Class Form1_Open
         SaveFileDialog1.Filter = "データベース(.mdb)|*.MDB"
         SaveFileDialog1.FilterIndex = 1
         SaveFileDialog1.FileName = NewDBFileName
-        Nonce = SaveFileDialog1.ShowDialog()
+        result = SaveFileDialog1.ShowDialog()
 
-        If Nonce = Windows.Forms.DialogResult.OK Then
+        If result = Windows.Forms.DialogResult.OK Then
             NewDBFileName = SaveFileDialog1.FileName
             ' The template SAIENDB.MDB is taken from the folder that holds the executable.
             If Dir(fn) = "" Then
@@ -630,7 +630,7 @@ Public Class Form1_Open
     ''' the registry here.
     ''' </summary>
     Private Sub Cmd_Ref_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim Nonce As DialogResult
+        Dim result As DialogResult
         Try
             If Saiencom.Sw_PathW <> "" Then
                 FolderBrowserDialog1.SelectedPath = Saiencom.Sw_PathW
@@ -641,9 +641,9 @@ Public Class Form1_Open
             FolderBrowserDialog1.Description = "データファイルの参照先を指定してください。"
             FolderBrowserDialog1.ShowNewFolderButton = False
 
-            Nonce = FolderBrowserDialog1.ShowDialog()
+            result = FolderBrowserDialog1.ShowDialog()
 
-            If Nonce = Windows.Forms.DialogResult.OK Then
+            If result = Windows.Forms.DialogResult.OK Then
                 If Strings.Right(FolderBrowserDialog1.SelectedPath, 1) <> "\" Then
                     Saiencom.Sw_PathW = FolderBrowserDialog1.SelectedPath & "\"
                 Else
@@ -655,7 +655,7 @@ Public Class Form1_Open
     End Sub
 
     Private Sub Cmd_Pic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim Nonce As DialogResult
+        Dim result As DialogResult
 
         Try
             If Saiencom.Sw_PicPath <> "" Then
@@ -667,9 +667,9 @@ Public Class Form1_Open
             FolderBrowserDialog1.Description = "野菜画像ファイルの参照先を指定してください。"
             FolderBrowserDialog1.ShowNewFolderButton = False
 
-            Nonce = FolderBrowserDialog1.ShowDialog()
+            result = FolderBrowserDialog1.ShowDialog()
 
-            If Nonce = Windows.Forms.DialogResult.OK Then
+            If result = Windows.Forms.DialogResult.OK Then
                 If Strings.Right(FolderBrowserDialog1.SelectedPath, 1) <> "\" Then
                     Saiencom.Sw_PicPath = FolderBrowserDialog1.SelectedPath & "\"
                 Else

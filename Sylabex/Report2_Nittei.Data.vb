@@ -83,7 +83,7 @@ Partial Public Class Report2_Nittei : Inherits DataDynamics.ActiveReports.Active
             Label_test.Visible = True
         End If
     End Sub
-    Private Sub Report2_Syolst_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport3.FetchEventArgs) Handles Me.FetchData
+    Private Sub Report2_Nittei_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport3.FetchEventArgs) Handles Me.FetchData
         txtDate.Value = Format(Date.Now, "yyyy.MM.dd")
         ' The base date is shown as yyyy.MM.dd, e.g. 20130224 becomes 2013.02.24.
         TextKijyun.Value = Format(Sw_DATE, "0000\.00\.00")
@@ -104,9 +104,9 @@ Partial Public Class Report2_Nittei : Inherits DataDynamics.ActiveReports.Active
         Fields("YM12").Value = Format(WW_HMM(12), "#") & "月"
         Fields("YM13").Value = Format(WW_HMM(13), "#") & "月"
 
-        Dim wkYMD As String = CNull(Fields("ＪＡＮコード").Value, "")
+        Dim wkJan As String = CNull(Fields("ＪＡＮコード").Value, "")
         ' Single quotes are doubled so the code is read as literal text inside the SQL string.
-        strSQL = "SELECT * FROM 品名台帳 WHERE Janコード = '" & Replace(wkYMD, "'", "''") & "'"
+        strSQL = "SELECT * FROM 品名台帳 WHERE Janコード = '" & Replace(wkJan, "'", "''") & "'"
         datSet2 = New DataSet("品名台帳")
         datSet2 = sqlDb(1).datasetFetch(1, strSQL, datSet2, "品名台帳")
         '↓↓↓2013/02/24 ADD↓↓↓
