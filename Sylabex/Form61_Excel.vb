@@ -88,8 +88,6 @@ Public Class Form61_Excel
 
     Private Sub Cbo_exp_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cbo_exp.SelectedIndexChanged
 
-        Dim w_pos As Integer
-
         ' The backslash is appended to the shared Sw_DatPath itself, so other users of it see the
         ' changed value too.
         If Microsoft.VisualBasic.Right$(Sw_DatPath, 1) <> "\" Then
@@ -98,8 +96,7 @@ Public Class Form61_Excel
 
         ' Sw_Excel 3 selects .xlsx names, and any other value gives .xls. SaveAs receives only
         ' this name, with no file-format argument.
-        w_pos = Sw_Excel
-        If w_pos = 3 Then
+        If Sw_Excel = 3 Then
             Select Case Cbo_exp.SelectedIndex
                 Case 0
                     ' Sheet exports include UriName and TenName in the name, while master exports

@@ -1676,19 +1676,17 @@ Partial Module Saiencom
     ''' </summary>
     Public Sub Read_Font_Rtn()
         Dim tFontFamily As FontFamily
-        Dim intCnt1 As System.Drawing.Text.InstalledFontCollection
+        Dim installedFonts As System.Drawing.Text.InstalledFontCollection
         Dim tF() As FontFamily
-        Dim Zentai As String
 
-        intCnt1 = New System.Drawing.Text.InstalledFontCollection()
-        tF = intCnt1.Families
+        installedFonts = New System.Drawing.Text.InstalledFontCollection()
+        tF = installedFonts.Families
         j = 0
         For Each tFontFamily In tF
             If tFontFamily.IsStyleAvailable(FontStyle.Regular) Then
-                Zentai = tFontFamily.Name
                 j = j + 1
                 ReDim Preserve ww_FontTbl(j)
-                ww_FontTbl(j) = Zentai
+                ww_FontTbl(j) = tFontFamily.Name
                 If j > 1000 Then
                     Exit For
                 End If
