@@ -94,19 +94,19 @@ Public Class Form21_Slist
                 j = 0
                 .BeginUpdate()
                 For i = 0 To datSet2.Tables("品名台帳").Rows.Count - 1
-                    Dp_Data(1) = CNull(datSet2.Tables("品名台帳").Rows.Item(CInt(i)).Item("ＪＡＮコード"), "")
-                    Dp_Data(2) = CNull(datSet2.Tables("品名台帳").Rows.Item(CInt(i)).Item("品名"), "")
+                    Dp_Data(1) = CNull(datSet2.Tables("品名台帳").Rows.Item(i).Item("ＪＡＮコード"), "")
+                    Dp_Data(2) = CNull(datSet2.Tables("品名台帳").Rows.Item(i).Item("品名"), "")
                     .Items.Add(New ListViewItem(New String() {Dp_Data(1), Dp_Data(2)}))
                     ' An empty start code, as on first load, takes the first listed code, so the
                     ' history and Txt_Sjan hold a real code.
                     If JanStartW = "" Then
-                        JanStartW = CNull(datSet2.Tables("品名台帳").Rows.Item(CInt(i)).Item("ＪＡＮコード"), "")
+                        JanStartW = CNull(datSet2.Tables("品名台帳").Rows.Item(i).Item("ＪＡＮコード"), "")
                     End If
                     j = j + 1
                     ' Only 28 rows are listed. The 28th row's code becomes JanEndW, the start of
                     ' the next page, so that row appears again at the top of the next page.
                     If j >= 28 Then
-                        JanEndW = CNull(datSet2.Tables("品名台帳").Rows.Item(CInt(i)).Item("ＪＡＮコード"), "")
+                        JanEndW = CNull(datSet2.Tables("品名台帳").Rows.Item(i).Item("ＪＡＮコード"), "")
                         Exit For
                     End If
                     ' This is reached only while fewer than 28 rows have been listed, so an empty

@@ -682,15 +682,15 @@ Public Class Form3_Print
             WW_Hat_End = Hat_ix
             Select Case Sw_HyoName
                 Case "ZU+"
-                    Paint_Zu_Rtn(CType(e.Graphics, System.Drawing.Graphics))
+                    Paint_Zu_Rtn(e.Graphics)
                 Case "ZULEFT"
                     Sw_Left = 0
-                    Paint_Zu_Rtn(CType(e.Graphics, System.Drawing.Graphics))
+                    Paint_Zu_Rtn(e.Graphics)
                 Case "HYO"
-                    Paint_Hyo_Rtn(CType(e.Graphics, System.Drawing.Graphics))
+                    Paint_Hyo_Rtn(e.Graphics)
                 Case "NITTEI"
 
-                    Paint_Zu_Rtn(CType(e.Graphics, System.Drawing.Graphics))
+                    Paint_Zu_Rtn(e.Graphics)
             End Select
         Else '全畑
             Chg_Mode_List()  ' 印刷カウント用の桁数をセットし直す
@@ -700,12 +700,12 @@ Public Class Form3_Print
                 WW_Hat_End = Hat_ix
                 Select Case Sw_HyoName
                     Case "ZU+"
-                        Paint_Zu_Rtn(CType(e.Graphics, System.Drawing.Graphics))
+                        Paint_Zu_Rtn(e.Graphics)
                     Case "ZULEFT"
                         Sw_Left = 0
-                        Paint_Zu_Rtn(CType(e.Graphics, System.Drawing.Graphics))
+                        Paint_Zu_Rtn(e.Graphics)
                     Case "HYO"
-                        Paint_Hyo_Rtn(CType(e.Graphics, System.Drawing.Graphics))
+                        Paint_Hyo_Rtn(e.Graphics)
                 End Select
                 If Sw_HyoName <> "HYO" Then
                     ' This moves the next plot to the right by its width plus 60. Tables use C_Pix
@@ -723,7 +723,7 @@ Public Class Form3_Print
                 C_Top = C_Top1
                 For dyIx = 1 To Hat_max
                     Hat_ix = dyIx
-                    Paint_Hyo_Rtn(CType(e.Graphics, System.Drawing.Graphics))
+                    Paint_Hyo_Rtn(e.Graphics)
                     C_Left = C_Left + HatTbl(Hat_ix).Wide * 3 * C_Pix + 60
                 Next dyIx
             End If

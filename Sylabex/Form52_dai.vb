@@ -81,7 +81,7 @@ Public Class Form52_dai
 
                         strSQL &= Val(CNull(DataGridView1.Item(0, i - 1).Value, 0)) & ","
                         '項目名
-                        strSQL &= "'" & Replace(CStr(CNull(DataGridView1.Item(1, i - 1).Value, " ")), "'", "''") & "'"
+                        strSQL &= "'" & Replace(CNull(DataGridView1.Item(1, i - 1).Value, " "), "'", "''") & "'"
 
                         strSQL &= ")"
 

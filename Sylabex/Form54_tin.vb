@@ -123,13 +123,13 @@ Public Class Form54_tin
                         strSQL = strSQL & Val(CNull(DataGridView1.Item(3, i - 1).Value, 0)) & ","              ' 区画
                         ' Single quotes are doubled so the text stays inside the SQL literal. An
                         ' empty cell is written as a single space, not an empty string.
-                        strSQL = strSQL & "'" & Replace(CStr(CNull(DataGridView1.Item(4, i - 1).Value, " ")), "'", "''") & "',"            ' JANコード
+                        strSQL = strSQL & "'" & Replace(CNull(DataGridView1.Item(4, i - 1).Value, " "), "'", "''") & "',"            ' JANコード
                         strSQL = strSQL & Val(CNull(DataGridView1.Item(5, i - 1).Value, 0)) & ","             ' 開始日
                         strSQL = strSQL & Val(CNull(DataGridView1.Item(6, i - 1).Value, 0)) & ","             ' 終了日
                         strSQL = strSQL & Val(CNull(DataGridView1.Item(7, i - 1).Value, 0)) & ","             ' 連作間隔
-                        strSQL = strSQL & "'" & Replace(CStr(CNull(DataGridView1.Item(8, i - 1).Value, " ")), "'", "''") & "',"             ' 施肥
-                        strSQL = strSQL & "'" & Replace(CStr(CNull(DataGridView1.Item(9, i - 1).Value, " ")), "'", "''") & "',"             ' 農薬
-                        strSQL = strSQL & "'" & Replace(CStr(CNull(DataGridView1.Item(10, i - 1).Value, " ")), "'", "''") & "'"            ' メモ
+                        strSQL = strSQL & "'" & Replace(CNull(DataGridView1.Item(8, i - 1).Value, " "), "'", "''") & "',"             ' 施肥
+                        strSQL = strSQL & "'" & Replace(CNull(DataGridView1.Item(9, i - 1).Value, " "), "'", "''") & "',"             ' 農薬
+                        strSQL = strSQL & "'" & Replace(CNull(DataGridView1.Item(10, i - 1).Value, " "), "'", "''") & "'"            ' メモ
                         strSQL = strSQL & ")"
                         sqlCmd = sqlDb(0).sqlExecute(0, strSQL)
                         sqlCmd.ExecuteNonQuery()

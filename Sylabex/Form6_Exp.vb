@@ -121,8 +121,8 @@ LndForm:
 
     Private Sub Cmd_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_OK.Click
 
-        SaveSetting(REG_KEY, "TmExp", "Top", CStr(Me.Top))
-        SaveSetting(REG_KEY, "TmExp", "Left", CStr(Me.Left))
+        SaveSetting(REG_KEY, "TmExp", "Top", Me.Top)
+        SaveSetting(REG_KEY, "TmExp", "Left", Me.Left)
 
         Me.Close()
 
@@ -154,10 +154,10 @@ LndForm:
             Buf = """" & Replace(CNull(datSet1.Tables("品名台帳").Rows(j).Item("Janコード"), ""), """", """""") & """"
             Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("品名台帳").Rows(j).Item("品名"), ""), """", """""") & """"
             Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("品名台帳").Rows(j).Item("品名カナ"), ""), """", """""") & """"
-            Buf = Buf & "," & CNull(datSet1.Tables("品名台帳").Rows(j).Item("大分類"), CInt(0))
-            Buf = Buf & "," & CNull(datSet1.Tables("品名台帳").Rows(j).Item("収穫日数"), CInt(0))
-            Buf = Buf & "," & CNull(datSet1.Tables("品名台帳").Rows(j).Item("連作間隔"), CInt(0))
-            Buf = Buf & "," & CNull(datSet1.Tables("品名台帳").Rows(j).Item("提供"), CInt(0))
+            Buf = Buf & "," & CNull(datSet1.Tables("品名台帳").Rows(j).Item("大分類"), 0)
+            Buf = Buf & "," & CNull(datSet1.Tables("品名台帳").Rows(j).Item("収穫日数"), 0)
+            Buf = Buf & "," & CNull(datSet1.Tables("品名台帳").Rows(j).Item("連作間隔"), 0)
+            Buf = Buf & "," & CNull(datSet1.Tables("品名台帳").Rows(j).Item("提供"), 0)
             Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("品名台帳").Rows(j).Item("コメント"), ""), """", """""") & """"
             sw.WriteLine(Buf)
         Next
@@ -188,13 +188,13 @@ LndForm:
         End If
 
         For j = 0 To datSet1.Tables("区画台帳").Rows.Count - 1
-            Buf = CNull(datSet1.Tables("区画台帳").Rows(j).Item("畑番号"), CInt(0))
-            Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("畝番号"), CInt(0))
-            Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("区画番号"), CInt(0))
+            Buf = CNull(datSet1.Tables("区画台帳").Rows(j).Item("畑番号"), 0)
+            Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("畝番号"), 0)
+            Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("区画番号"), 0)
             Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("区画台帳").Rows(j).Item("Janコード"), ""), """", """""") & """"
-            Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("開始日"), CInt(0))
-            Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("終了日"), CInt(0))
-            Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("連作間隔"), CInt(0))
+            Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("開始日"), 0)
+            Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("終了日"), 0)
+            Buf = Buf & "," & CNull(datSet1.Tables("区画台帳").Rows(j).Item("連作間隔"), 0)
             Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("区画台帳").Rows(j).Item("施肥"), ""), """", """""") & """"
             Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("区画台帳").Rows(j).Item("農薬"), ""), """", """""") & """"
             Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("区画台帳").Rows(j).Item("メモ"), ""), """", """""") & """"
@@ -226,7 +226,7 @@ LndForm:
         End If
 
         For j = 0 To datSet1.Tables("大分類").Rows.Count - 1
-            Buf = CNull(datSet1.Tables("大分類").Rows(j).Item("大分類"), CInt(0))
+            Buf = CNull(datSet1.Tables("大分類").Rows(j).Item("大分類"), 0)
             Buf = Buf & ",""" & Replace(CNull(datSet1.Tables("大分類").Rows(j).Item("大分類名"), ""), """", """""") & """"
             sw.WriteLine(Buf)
         Next

@@ -2055,7 +2055,7 @@ Partial Module Saiencom
         End If
         Dim iy As Integer
 
-        iy = CInt(j)
+        iy = j
         iy = iy + 1
         ' "/" is a literal in a numeric format, so 123456 becomes 12/34/56.
         ww_Hinmei(iy) = Format(ww_SDay, "00/00/00")
