@@ -59,7 +59,7 @@ Public Class Form1_Open
         Width = 640
         Height = 448
 
-        Label_Version.Text = "Ver.3.01 (4065)"
+        Label_Version.Text = "Ver." & Saiencom.C_Version
 
         If Saiencom.Sw_Kidou_Menu = 0 Then
             ' 初期設定を実行
@@ -123,7 +123,7 @@ Public Class Form1_Open
         End If
 
         Saiencom.Sw_Size = 0
-        Saiencom.Sw_BackColor = 7449036
+        Saiencom.Sw_BackColor = Saiencom.gTuti
 
         ' CLng throws on non-numeric text, which the Catch in Form1_Open_Load reports. A stored 0
         ' is treated as unset and replaced with 33.
@@ -140,7 +140,7 @@ Public Class Form1_Open
 
         Saiencom.Sw_G_Wide = 400
         Saiencom.Sw_G_Sokohei = 30
-        Saiencom.Sw_G_Sokocol = 7449036
+        Saiencom.Sw_G_Sokocol = Saiencom.gTuti
 
         Saiencom.Sw_T_ItaCol = 0
         Saiencom.Sw_T_Height = 90
@@ -503,7 +503,7 @@ Public Class Form1_Open
                     destHeight = 113
                     ' This draws on the control's surface, not into Pic_Gazou.Image. Timer1
                     ' therefore calls this handler again during the first seconds after loading.
-                    g.DrawImage(a, 0, 0, 101, 113)
+                    g.DrawImage(a, 0, 0, destWidth, destHeight)
 
                     ' 画像を解放
                     a.Dispose()

@@ -32,8 +32,8 @@ Public Class Form3_Print
                 Me.Left = wLeft
                 Me.Top = wTop
             End If
-            Me.Width = 1034
-            Me.Height = 756
+            Me.Width = C_FRM_WIDTH1
+            Me.Height = C_FRM_HEIGHT1
 
             ' Order matters: index 0 is all plots on one sheet, 1..Hat_max are single plots in
             ' HatTbl order, and Hat_max+1 is all plots separately. Cmd_Print_Rtn and
@@ -125,7 +125,7 @@ Public Class Form3_Print
             ' stored FontNum is that index.
             Cbo_FontNum.Items.Clear()
             Cbo_FontNum.Items.Add("－")
-            For i = 1 To 10
+            For i = 1 To CC_Font_Max
                 Cbo_FontNum.Items.Add(CC_Font(i))
             Next i
             Cbo_FontNum.SelectedIndex = ww_FontNum
@@ -137,7 +137,7 @@ Public Class Form3_Print
             End If
             Cbo_FontNum1.Items.Clear()
             Cbo_FontNum1.Items.Add("－")
-            For i = 1 To 10
+            For i = 1 To CC_Font_Max
                 Cbo_FontNum1.Items.Add(CC_Font(i))
             Next i
             Cbo_FontNum1.SelectedIndex = ww_FontNum1

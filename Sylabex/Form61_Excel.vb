@@ -260,9 +260,8 @@ Public Class Form61_Excel
             ' column.
             i = i + 1
             j = 1
-            ' -4152 is Excel's right-alignment constant. The all-# format shows the code as whole
-            ' digits without an exponent.
-            xlSht1.Cells(i, j).HorizontalAlignment = -4152
+            ' The all-# format shows the code as whole digits without an exponent.
+            xlSht1.Cells(i, j).HorizontalAlignment = xlHAlignRight
             xlSht1.Cells(i, j).NumberFormatLocal = "#############"
             xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("大分類").Rows(Saiencom.j).Item("大分類")), 0)
             j = 2
@@ -335,7 +334,7 @@ Public Class Form61_Excel
         For Saiencom.j = 0 To datSet1.Tables("メーカー台帳").Rows.Count - 1
             i = i + 1
             j = 1
-            xlSht1.Cells(i, j).HorizontalAlignment = -4152
+            xlSht1.Cells(i, j).HorizontalAlignment = xlHAlignRight
             xlSht1.Cells(i, j).NumberFormatLocal = "#############"
             xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("メーカー台帳").Rows(Saiencom.j).Item("メーカー")), 0)
             j = 2
@@ -427,7 +426,7 @@ Public Class Form61_Excel
         For Saiencom.j = 0 To datSet1.Tables("品名台帳").Rows.Count - 1
             i = i + 1
             j = 1
-            xlSht1.Cells(i, j).HorizontalAlignment = -4152
+            xlSht1.Cells(i, j).HorizontalAlignment = xlHAlignRight
             xlSht1.Cells(i, j).NumberFormatLocal = "#############"
             ' The JAN code is written from text, with "" for null, and right-aligned like the
             ' numeric codes in the other exports.
@@ -540,7 +539,7 @@ Public Class Form61_Excel
         For Saiencom.j = 0 To datSet1.Tables("中分類").Rows.Count - 1
             i = i + 1
             j = 1
-            xlSht1.Cells(i, j).HorizontalAlignment = -4152
+            xlSht1.Cells(i, j).HorizontalAlignment = xlHAlignRight
             xlSht1.Cells(i, j).NumberFormatLocal = "#############"
             xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("中分類").Rows(Saiencom.j).Item("中分類")), 0)
             j = 2
@@ -790,7 +789,7 @@ KENSAKU:
         xlSht1.Cells(j, i) = Hin_sag
 
         i = 5
-        xlSht1.Cells(j, i).HorizontalAlignment = -4152
+        xlSht1.Cells(j, i).HorizontalAlignment = xlHAlignRight
         xlSht1.Cells(j, i).NumberFormatLocal = "#############"
         xlSht1.Cells(j, i) = Com_ca
 

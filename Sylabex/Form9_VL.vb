@@ -22,7 +22,7 @@ Public Class Form9_VL
         Else
             LabelUser.Text = MyUser & "　様"
         End If
-        Label_Version.Text = "3.01 (4065)"
+        Label_Version.Text = C_Version
         ' Load sets the window size itself.
         Height = 463 : Width = 472
     End Sub

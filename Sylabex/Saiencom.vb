@@ -504,7 +504,7 @@ Partial Module Saiencom
     Public Hik_max(1, 20) As Integer
 
     Public Const CC_Font_Max As Integer = 10
-    Public CC_Font(10) As Integer
+    Public CC_Font(CC_Font_Max) As Integer
     Public Rensaku_max As Integer
 
     Public Structure SyoREC                         '品目台帳
@@ -1248,7 +1248,7 @@ Partial Module Saiencom
         C_Col_C = gGreen
         C_Col_X(1) = &HCCFFFF
         C_Col_X(2) = &HFFCCCC     '青
-        C_Col_X(3) = &H8080FF
+        C_Col_X(3) = gRed
         C_Col_X(4) = &H66FFCC
         C_Col_X(5) = &HC0C0C0    '灰色
         C_Col_X(6) = &HFF00FF   'マジェンタ
@@ -1267,7 +1267,7 @@ Partial Module Saiencom
         ' here, and the font and print settings and CC_Font below are not set.
         If Sw_Folder = 1 Then
             rc = MsgBox("""C:\菜園プランナー""フォルダを作成してサンプルをコピーします。", MsgBoxStyle.Exclamation, "標準フォルダ作成")
-            If rc <> 1 Then
+            If rc <> IDOK Then
                 Exit Sub
             End If
             Call MkDir_rtn()
@@ -1349,7 +1349,7 @@ Partial Module Saiencom
         CC_Font(4) = 10
         CC_Font(5) = 11
         CC_Font(6) = 12
-        CC_Font(7) = C_Hyo_PriceCard
+        CC_Font(7) = 14
         CC_Font(8) = 16
         CC_Font(9) = 18
         CC_Font(10) = 20
