@@ -168,12 +168,10 @@ Public Class Form1_Open
     End Sub
 
     Private Sub Open_Disp_Rtn()
-        Dim TestData, SQL As String
         Dim FileSys() As String
-        Dim FileSucc, TestData1 As String
-        Dim K, i As Integer
+        Dim FileSucc As String
+        Dim K As Integer
         Dim myStr(3) As String
-        Dim Sub_main As String = ""
         Dim TestData4 As String
 
         If UCase(Strings.Right(Saiencom.Sw_PathW, 4)) = ".MDB" Then
@@ -267,24 +265,12 @@ Public Class Form1_Open
             ListView1.Items.Item(0).Selected = True
         End If
 
-        '画像のアドレス　画像ファイル名
-        TestData1 = Saiencom.Sw_PicPath
-
-        If Strings.Right(TestData1, 1) <> "\" Then TestData1 = TestData1 & "\"
-
-        Sub_main = "LoadPicture"
-        Sub_main = "Exit"
-
         Pic_Gazou.Visible = True
 
     End Sub
 
     Private Sub Cmd_Next_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_Next.Click
-        Dim i, j, K As Double
-        Dim Sub_main As String = ""
         Dim TestData, dbData, FName As String
-
-        Dim ASQL As String
 
         ' When opening an existing file, a list row must have been selected to set
         ' DB_File_Name_Nm.
@@ -467,7 +453,6 @@ Public Class Form1_Open
 
     Private Sub ListView1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
         Dim a As System.Drawing.Image ' 画像オブジェクト
-        Dim hdc, wdth, y, yt, x As Long
         Dim destWidth, destHeight As Long
         Dim g As System.Drawing.Graphics
         g = Pic_Gazou.CreateGraphics
@@ -497,8 +482,6 @@ Public Class Form1_Open
                     a = System.Drawing.Image.FromFile(Replace(dbData, "\", IO.Path.DirectorySeparatorChar))
 
                     ' 画像を作成する
-                    hdc = 0
-                    y = 0
                     destWidth = 101
                     destHeight = 113
                     ' This draws on the control's surface, not into Pic_Gazou.Image. Timer1
@@ -521,7 +504,7 @@ Public Class Form1_Open
 
     Private Sub New_Click()
         '新しいデータベースを作成する
-        Dim TestData, SQL, NewDBFileName As String
+        Dim TestData, NewDBFileName As String
         Dim result As DialogResult
         Dim FileSucc As Integer
 

@@ -160,18 +160,15 @@ Public Class Form21_Slist
             ' stays blank if the file is missing.
             g.FillRectangle(br, 0, 0, 96, 125)
             For Each Item As ListViewItem In ListView1.SelectedItems
-                Dim w_Jan, w_Yasai As String
+                Dim w_Jan As String
                 w_Jan = Item.SubItems(0).Text
-                w_Yasai = Item.SubItems(1).Text
 
                 'イメージサイズをピクチャBOXに合わせる
                 If Len(w_Jan) >= 1 Then
-                    Dim w_X As Integer
                     Dim w_Height As Long
                     Dim w_width As Long
                     Dim w_Top As Long
                     Dim w_Left As Long
-                    w_X = 0
                     ' JanCodeW is set here and cleared by a search that lists nothing, so OK
                     ' returns the code of the last selected row.
                     JanCodeW = CNull(w_Jan, "")

@@ -6,14 +6,11 @@ Imports System.Drawing.Printing
 ''' schedule and history reports go through ActiveReports in Viewer1.
 ''' </summary>
 Public Class Form3_Print
-    Dim cn As Object, rs As Object
-    Dim WW_Net As Integer
     ''' <summary>
     ''' These hold the last value synced between each text box and its scroll bar, so a typed value
     ''' can be told apart from a scroll.
     ''' </summary>
     Dim oldGyokan As Integer, oldGyokan1 As Integer, oldBairitu As Integer
-    Dim WW_HH As String
 
     Private Sub Form3_Print_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim wLeft As Integer, wTop As Integer
@@ -554,7 +551,6 @@ Public Class Form3_Print
     ''' same month a year later.
     ''' </summary>
     Private Sub Print_Nittei_Rtn() '日程表
-        Dim w1_Hat_jj As Integer
         Dim Nen As Integer, Gti As Integer
         Dim DATE1 As Long, DATE2 As Long
         Dim myReport2 As New Report2_Nittei  ' ＊＊追加＊＊
@@ -573,7 +569,6 @@ Public Class Form3_Print
             With Me
                 If Sw_HyoName = "NITTEI" Then
                     j = 0
-                    w1_Hat_jj = 0 ' 畑カウント
                     '  SQL文の生成
                     strSQL = "SELECT w1.連番 AS 連番, w1.畑番号 AS 畑番号, w1.畝番号 AS 畝番号, w1.区画番号 AS 区画番号, w1.ＪＡＮコード AS ＪＡＮコード "
                     strSQL = strSQL & ", w1.開始日 AS 開始日, w1.終了日 AS 終了日"
@@ -615,7 +610,6 @@ Public Class Form3_Print
     ''' the end of the current month.
     ''' </summary>
     Private Sub Print_Rireki_Rtn() '栽培履歴表
-        Dim w1_Hat_jj As Integer
         Dim Nen As Integer, Gti As Integer
         Dim DATE1 As Long, DATE2 As Long
         Dim myReport3 As New Report3_Rireki ' ＊＊追加＊＊
@@ -633,7 +627,6 @@ Public Class Form3_Print
 
                 If Sw_HyoName = "RIREKI" Then
                     j = 0
-                    w1_Hat_jj = 0 ' 畑カウント
                     ' SQL文の生成
                     strSQL = "SELECT w1.連番 AS 連番, w1.畑番号 AS 畑番号, w1.畝番号 AS 畝番号, w1.区画番号 AS 区画番号, w1.ＪＡＮコード AS ＪＡＮコード "
                     strSQL = strSQL & ", w1.開始日 AS 開始日, w1.終了日 AS 終了日, w1.メモ AS メモ, w1.施肥 AS 施肥, w1.農薬 AS 農薬"

@@ -574,7 +574,6 @@ Public Class Form61_Excel
     ''' together, so the same item split by another item within one row gives two output rows.
     ''' </summary>
     Private Sub Excel_Tanadata_Rtn()
-        Dim Sw_Brk As Integer
         Dim i As Integer
         Dim j As Integer
         Dim Hat_no As Integer
@@ -592,12 +591,10 @@ Public Class Form61_Excel
         Dim Kou_tan As Single
         Dim Sek_noQ As String
         Dim Kuk_no As Integer
-        Dim Sw_Une As Integer
         Dim Sw_Une_ix As Integer
         Dim KukFlg As Integer
         Dim Face_ix As Integer
         Dim End_Flg As Integer
-        Dim Km_sQty As Integer
 
 
         Dim xlApp1 As Object
@@ -655,8 +652,6 @@ Public Class Form61_Excel
         Face_ix = 0
         KukFlg = 0
         End_Flg = 0
-        Sw_Brk = 0
-        Km_sQty = 0
         Saiencom.j = 0
 
         Dim Box_Wk As Long

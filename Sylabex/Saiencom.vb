@@ -2005,11 +2005,6 @@ Partial Module Saiencom
         If Gyo >= 6 Then
             MaxI = MaxI + 1
         End If
-        Dim Gyo_X As Integer
-        Gyo_X = 0
-        If Gyo >= 2 And Gyo <= 5 Then
-            Gyo_X = 1
-        End If
         ' Single quotes are doubled to keep the code inside the SQL string literal.
         strSQL = "SELECT * FROM 品名台帳 WHERE ＪＡＮコード = '" & Replace(ww_jan, "'", "''") & "'"
         datSet2 = New DataSet("品名台帳")
