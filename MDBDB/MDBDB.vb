@@ -16,10 +16,6 @@ Imports System.Data.OleDb
 ''' </summary>
 Public Class MDBDB
 
-    ''' <summary>
-    ''' VB array bounds are upper indexes, so (3) gives four slots; any other number throws
-    ''' IndexOutOfRangeException.
-    ''' </summary>
     Dim sqlCon(3) As OleDb.OleDbConnection
     Dim sqlTran(3) As OleDb.OleDbTransaction
     Dim strCon(3) As String
