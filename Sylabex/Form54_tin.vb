@@ -137,7 +137,7 @@ Public Class Form54_tin
                 Next
                 sqlDb(0).CommitTransaction(0)    '「コミット」
                 ' ww_MdbTime is multiplied by 1000 before the pause, so a value of 2 passes 2000.
-                Saiencom.Sleep((ww_MdbTime * 1000))
+                Saiencom.Sleep(ww_MdbTime * 1000)
 
                 ' *** 区画レイアウト更新
                 DSP_Kuk_max = 0

@@ -263,9 +263,9 @@ Public Class Form61_Excel
             ' The all-# format shows the code as whole digits without an exponent.
             xlSht1.Cells(i, j).HorizontalAlignment = xlHAlignRight
             xlSht1.Cells(i, j).NumberFormatLocal = "#############"
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("大分類").Rows(Saiencom.j).Item("大分類")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("大分類").Rows(Saiencom.j).Item("大分類"), 0)
             j = 2
-            xlSht1.Cells(i, j) = Saiencom.CNull((datSet1.Tables("大分類").Rows(Saiencom.j).Item("大分類名")), "")
+            xlSht1.Cells(i, j) = Saiencom.CNull(datSet1.Tables("大分類").Rows(Saiencom.j).Item("大分類名"), "")
         Next
 
         xlSht1 = Nothing
@@ -336,9 +336,9 @@ Public Class Form61_Excel
             j = 1
             xlSht1.Cells(i, j).HorizontalAlignment = xlHAlignRight
             xlSht1.Cells(i, j).NumberFormatLocal = "#############"
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("メーカー台帳").Rows(Saiencom.j).Item("メーカー")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("メーカー台帳").Rows(Saiencom.j).Item("メーカー"), 0)
             j = 2
-            xlSht1.Cells(i, j) = Saiencom.CNull((datSet1.Tables("メーカー台帳").Rows(Saiencom.j).Item("メーカー名")), "")
+            xlSht1.Cells(i, j) = Saiencom.CNull(datSet1.Tables("メーカー台帳").Rows(Saiencom.j).Item("メーカー名"), "")
         Next
 
         xlSht1 = Nothing
@@ -430,49 +430,49 @@ Public Class Form61_Excel
             xlSht1.Cells(i, j).NumberFormatLocal = "#############"
             ' The JAN code is written from text, with "" for null, and right-aligned like the
             ' numeric codes in the other exports.
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("Janコード")), "")
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("Janコード"), "")
             j = 2
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("野菜名")), "")
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("野菜名"), "")
             j = 3
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("メーカー")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("メーカー"), 0)
             j = 4
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("横")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("横"), 0)
             j = 5
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("縦")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("縦"), 0)
             j = 6
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("奥")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("奥"), 0)
             j = 7
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("売価")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("売価"), 0)
             j = 8
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("原価")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("原価"), 0)
             j = 9
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("売上数量")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("売上数量"), 0)
             j = 10
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("売上金額")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("売上金額"), 0)
             j = 11
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("粗利益")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("粗利益"), 0)
             j = 12
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("大分類")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("大分類"), 0)
             j = 13
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("中分類")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("中分類"), 0)
             j = 14
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("イメージ")), "")
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("イメージ"), "")
             j = 15
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("野菜コード１")), "")
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("野菜コード１"), "")
             j = 16
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("野菜コード２")), "")
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("野菜コード２"), "")
             j = 17
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("野菜コード３")), "")
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("野菜コード３"), "")
             j = 18
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("発注点")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("発注点"), 0)
             j = 19
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("発注単位")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("発注単位"), 0)
             j = 20
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("予備１")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("予備１"), 0)
             j = 21
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("予備２")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("予備２"), 0)
             j = 22
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("予備３")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("品名台帳").Rows(Saiencom.j).Item("予備３"), 0)
         Next
 
         xlSht1 = Nothing
@@ -541,9 +541,9 @@ Public Class Form61_Excel
             j = 1
             xlSht1.Cells(i, j).HorizontalAlignment = xlHAlignRight
             xlSht1.Cells(i, j).NumberFormatLocal = "#############"
-            xlSht1.Cells(i, j).Value = Saiencom.CNull((datSet1.Tables("中分類").Rows(Saiencom.j).Item("中分類")), 0)
+            xlSht1.Cells(i, j).Value = Saiencom.CNull(datSet1.Tables("中分類").Rows(Saiencom.j).Item("中分類"), 0)
             j = 2
-            xlSht1.Cells(i, j) = Saiencom.CNull((datSet1.Tables("中分類").Rows(Saiencom.j).Item("中分類名")), "")
+            xlSht1.Cells(i, j) = Saiencom.CNull(datSet1.Tables("中分類").Rows(Saiencom.j).Item("中分類名"), "")
         Next
 
         xlSht1 = Nothing
@@ -663,10 +663,10 @@ Public Class Form61_Excel
         Do While (Saiencom.j <= datSet1.Tables("区画台帳").Rows.Count - 1)
 
             KukFlg = 1
-            Hat_no = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("畑番号")), 0)
-            Kou_no = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("畝番号")), 0)
-            Kuk_no = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("区画番号")), 0)
-            Jan_cod = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("Janコード")), "")
+            Hat_no = CNull(datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("畑番号"), 0)
+            Kou_no = CNull(datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("畝番号"), 0)
+            Kuk_no = CNull(datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("区画番号"), 0)
+            Jan_cod = CNull(datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("Janコード"), "")
 
             ' The first row only seeds the run fields. It then falls through to the match test
             ' below, which succeeds and counts it as face 1.
@@ -677,15 +677,15 @@ Public Class Form61_Excel
                 Kou_ix = Kou_no
                 Hin_sag = Kuk_no
                 Com_ca = Jan_cod
-                Face_Wk = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("陳列面")), 0)
+                Face_Wk = CNull(datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("陳列面"), 0)
                 ' Keeps only the last digit of 陳列面: 123 formats to "0123" and gives 3, and 7
                 ' formats to "0007" and gives 7. Assigning to the Long turns the digit back into a
                 ' number.
                 Face_Wk = Microsoft.VisualBasic.Right(Format(Face_Wk, "0000"), 1)
-                Box_Wk = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("積畝数")), 0)
+                Box_Wk = CNull(datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("積畝数"), 0)
             End If
 
-            Kuk_no = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("区画番号")), 0)
+            Kuk_no = CNull(datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("区画番号"), 0)
 
             ' Hat_ix, Kou_ix, Com_ca and Hin_sag describe the run being counted. Hin_sag keeps the
             ' first plot number of the run.
@@ -704,9 +704,9 @@ GOGO:
                 Kou_ix = Kou_no
                 Com_ca = Jan_cod
                 Hin_sag = Kuk_no
-                Face_Wk = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("陳列面")), 0)
+                Face_Wk = CNull(datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("陳列面"), 0)
                 Face_Wk = Microsoft.VisualBasic.Right(Format(Face_Wk, "0000"), 1)
-                Box_Wk = CNull((datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("積畝数")), 0)
+                Box_Wk = CNull(datSet1.Tables("区画台帳").Rows(Saiencom.j).Item("積畝数"), 0)
             End If
 
             Saiencom.j = Saiencom.j + 1
@@ -766,7 +766,7 @@ KENSAKU:
         datSet3 = New DataSet("畑台帳")
         datSet3 = sqlDb(0).datasetFetch(0, strSQL, datSet3, "畑台帳")
         If datSet3.Tables("畑台帳").Rows.Count > 0 Then
-            Hat_nm = CNull((datSet3.Tables("畑台帳").Rows(0).Item("畑名")), "")
+            Hat_nm = CNull(datSet3.Tables("畑台帳").Rows(0).Item("畑名"), "")
         Else
             Hat_nm = ""
         End If
@@ -794,10 +794,10 @@ KENSAKU:
         datSet2 = New DataSet("品名台帳")
         datSet2 = sqlDb(1).datasetFetch(1, strSQL, datSet2, "品名台帳")
         If datSet2.Tables("品名台帳").Rows.Count > 0 Then
-            Yasai_nm = CNull((datSet2.Tables("品名台帳").Rows(0).Item("品名")), "")
-            maker = CNull((datSet2.Tables("品名台帳").Rows(0).Item("メーカー")), 0)
-            Hin_tan = CNull((datSet2.Tables("品名台帳").Rows(0).Item("売価")), 0)
-            Kou_tan = CNull((datSet2.Tables("品名台帳").Rows(0).Item("原価")), 0)
+            Yasai_nm = CNull(datSet2.Tables("品名台帳").Rows(0).Item("品名"), "")
+            maker = CNull(datSet2.Tables("品名台帳").Rows(0).Item("メーカー"), 0)
+            Hin_tan = CNull(datSet2.Tables("品名台帳").Rows(0).Item("売価"), 0)
+            Kou_tan = CNull(datSet2.Tables("品名台帳").Rows(0).Item("原価"), 0)
         Else
             Yasai_nm = ""
             maker = 0
@@ -812,7 +812,7 @@ KENSAKU:
         datSet4 = New DataSet("メーカー台帳")
         datSet4 = sqlDb(1).datasetFetch(1, strSQL, datSet4, "メーカー台帳")
         If datSet4.Tables("メーカー台帳").Rows.Count > 0 Then
-            Maker_nm = CNull((datSet4.Tables("メーカー台帳").Rows(0).Item("メーカー名")), " ")
+            Maker_nm = CNull(datSet4.Tables("メーカー台帳").Rows(0).Item("メーカー名"), " ")
         Else
             Maker_nm = " "
         End If
