@@ -270,7 +270,7 @@ Public Class Form1_Open
     End Sub
 
     Private Sub Cmd_Next_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_Next.Click
-        Dim TestData, dbData, FName As String
+        Dim TestData As String
 
         ' When opening an existing file, a list row must have been selected to set
         ' DB_File_Name_Nm.
@@ -291,16 +291,6 @@ Public Class Form1_Open
         If Opt_File1.Checked = True Then
             Call New_Click()
             If Saiencom.rc = 0 Then Exit Sub
-        Else
-
-            '選択された台帳ファイルを読み込む
-            For Each Fitem As ListViewItem In ListView1.SelectedItems
-                'MDBファイルを開く
-                TestData = Fitem.SubItems(0).Text
-                dbData = Fitem.SubItems(1).Text
-                FName = Fitem.SubItems(2).Text
-            Next
-
         End If
 
         'パスを設定する
@@ -462,9 +452,7 @@ Public Class Form1_Open
 
 
                 'MDBファイルを開く
-                Dim TestData, dbData, FName As String
-                TestData = Fitem.SubItems(0).Text
-                dbData = Fitem.SubItems(1).Text
+                Dim dbData, FName As String
                 FName = Fitem.SubItems(2).Text
 
                 If Len(FName) < 1 Then Continue For
@@ -516,7 +504,6 @@ Public Class Form1_Open
 
         ' 新規ファイル名の存在チェック
         NewDBFileName = ""
-        Dim FreeName As String = ""
 
         FileSucc = 0
         If Strings.Right(Saiencom.Sw_DatPath, 1) = "\" Then
@@ -535,7 +522,6 @@ Public Class Form1_Open
             End If
 
             If Dir(NewDBFileName) = "" And FileSucc = 0 Then
-                FreeName = NewDBFileName
                 FileSucc = 1
                 Exit For
             End If
